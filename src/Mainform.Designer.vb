@@ -1,0 +1,56 @@
+Partial Class Mainform
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents UsrPanel1 As MimeNex.usrPanel
+    Friend WithEvents optACTION_Plusieurs_Excel As System.Windows.Forms.RadioButton
+    Friend WithEvents optACTION_Plusieurs_Cheque As System.Windows.Forms.RadioButton
+    Friend WithEvents optACTION_Un_cheque As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Onglets As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents ongUn_cheque As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents ongVerso As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents cmdETAPE_Suivant As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdETAPE_Precedent As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdCHEQUE_Imprimer As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdUN_CHEQUE_Nouveau As C1.Win.C1Input.C1Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents txtUN_CHEQUE_Montant As usrTexteBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents chkUN_CHEQUE_Sauvegarder As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdUN_CHEQUE_RECTO_Imprimer As C1.Win.C1Input.C1Button
+    Friend WithEvents ongPlusieurs_Cheque As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents ongPlusieurs_Excel As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents chkVERSO_SIGNATURE_Is As System.Windows.Forms.CheckBox
+    Friend WithEvents cmdVERSO_Imprimer As C1.Win.C1Input.C1Button
+    Friend WithEvents txtVERSO_Content As usrTexteBox
+    Friend WithEvents cmdVERSO_MODELE_Nouveau As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdVERSO_MODELE_Ouvrir As C1.Win.C1Input.C1Button
+    Friend WithEvents cmdVERSO_MODELE_Enregistrer As C1.Win.C1Input.C1Button
+    Friend WithEvents C1ToolBar1 As C1.Win.C1Command.C1ToolBar
+    Friend WithEvents C1CommandLink2 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1CommandLink3 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1CommandLink4 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents c1COMMAND_Provider As C1.Win.C1Command.C1CommandHolder
+    Friend WithEvents cmdVERSO_ALIGN_X_Centre As C1.Win.C1Command.C1Command
+    Friend WithEvents cmdVERSO_ALIGN_X_Droite As C1.Win.C1Command.C1Command
+    Friend WithEvents cmdVERSO_ALIGN_Y_Haut As C1.Win.C1Command.C1Command
+    Friend WithEvents cmdVERSO_ALIGN_Y_Centre As C1.Win.C1Command.C1Command
+    Friend WithEvents cmdVERSO_ALIGN_Y_Bas As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink1 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1CommandLink5 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1CommandLink6 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents cmdVERSO_Police As C1.Win.C1Command.C1Command
+    Friend WithEvents cmdVERSO_Couleur As C1.Win.C1Command.C1Command
+    Friend WithEvents C1CommandLink7 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents C1CommandLink8 As C1.Win.C1Command.C1CommandLink
+    Friend WithEvents chkPLUSIEURS_CHEQUE_VERSO_Unique As System.Windows.Forms.CheckBox
+    Friend WithEvents txtCHEQUE_Ville As usrTexteBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents chkPLUSIEURS_CHEQUE_Sauvegarder As System.Windows.Forms.CheckBox
+    Friend WithEvents cldCHEQUE_Date As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents TabPLUSIEURS_CHEQUE_Listing As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+End Class

@@ -1,0 +1,24 @@
+Partial Public Class usrTexteBox
+    Inherits System.Windows.Forms.TextBox
+
+    'UserControl remplace la méthode Dispose pour nettoyer la liste des composants.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Requise par le Concepteur Windows Form
+    Private components As System.ComponentModel.IContainer
+
+    'REMARQUE : la procédure suivante est requise par le Concepteur Windows Form
+    'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
+    'Ne la modifiez pas à l'aide de l'éditeur de code.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Size = New System.Drawing.Size(197, 20)
+        Me.MaxLength = 100
+    End Sub
+
+End Class

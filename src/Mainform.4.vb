@@ -457,6 +457,16 @@ Public Class ClsDatabase_Access_2003
     Private dbComm As OleDb.OleDbCommand
     Friend dbRead As OleDb.OleDbDataReader
     Public SQL As String = ""
+    ''' <summary>Valeurs des paramètres positionnels "?" de la prochaine requête, vidées après chaque exécution.</summary>
+    Public Parametres As New List(Of Object)
+
+    Private Function Commande(ByVal Requete As String) As OleDb.OleDbCommand
+        Commande = New OleDb.OleDbCommand(Requete, dbConn)
+        For Each Valeur As Object In Parametres
+            Commande.Parameters.AddWithValue("?", Valeur)
+        Next
+        Parametres.Clear()
+    End Function
 
     Public Sub New()
         Dim ChaineConnexion As String
@@ -475,7 +485,7 @@ Public Class ClsDatabase_Access_2003
     End Sub
 
     Public Sub Execute()
-        dbComm = New OleDb.OleDbCommand(SQL, dbConn)
+        dbComm = Commande(SQL)
         dbComm.ExecuteNonQuery()
         dbComm.Dispose()
 
@@ -493,7 +503,7 @@ Public Class ClsDatabase_Access_2003
         Dim ID As Long
         Dim dbR As OleDb.OleDbDataReader
 
-        dbComm = New OleDb.OleDbCommand(SQL, dbConn)
+        dbComm = Commande(SQL)
         dbComm.ExecuteNonQuery()
 
         ' @@identity is read on the same connection straight after the insert, because Jet returns
@@ -523,7 +533,7 @@ Public Class ClsDatabase_Access_2003
     ''' Reader_Close when done. Only one reader can be open at a time, since dbComm is shared.
     ''' </summary>
     Public Sub Reader()
-        dbComm = New OleDb.OleDbCommand(SQL, dbConn)
+        dbComm = Commande(SQL)
         dbRead = dbComm.ExecuteReader()
     End Sub
 

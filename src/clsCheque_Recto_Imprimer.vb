@@ -162,7 +162,7 @@ Public Class clsCheque_Recto_Imprimer
                     ' When enabled, the security character brackets the payee, the figures and the
                     ' words. When disabled, it is empty and adds nothing.
                     rot_Texte = rot_CHEQUE_SECURITE_Caractere & CHEQUE_Ordre & rot_CHEQUE_SECURITE_Caractere
-                    Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                 End If
             End If
         End If
@@ -175,7 +175,7 @@ Public Class clsCheque_Recto_Imprimer
             rot_Zone = ModConversion_Cm.ToMm(rot_ZoneCM)
             If Inside_Is(rot_Zone, CHEQUE_Zone) Then
                 rot_Texte = ModDate.Format(Opener.cldCHEQUE_Date.Value)
-                Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
             End If
         End If
 
@@ -188,7 +188,7 @@ Public Class clsCheque_Recto_Imprimer
             If Inside_Is(rot_Zone, CHEQUE_Zone) Then
                 If Opener.txtCHEQUE_Ville.Text <> "" Then
                     rot_Texte = Opener.txtCHEQUE_Ville.Text
-                    Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                 End If
             End If
         End If
@@ -205,7 +205,7 @@ Public Class clsCheque_Recto_Imprimer
                     rot_Texte = rot_CHEQUE_SECURITE_Caractere & ModNombre.Format(CHEQUE_Montant) & rot_CHEQUE_SECURITE_Caractere
                     ' The figures use the print font enlarged by 2 points, right-aligned and
                     ' vertically centred. The one-line words use the same settings.
-                    Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
+                    ModImpression_Rotate90.Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
                 End If
             End If
 
@@ -250,7 +250,7 @@ Public Class clsCheque_Recto_Imprimer
                                 ' does not fit ends line one, and iIndex still points at it, so
                                 ' the second loop starts with that word.
                                 If Texte01_Left + Texte01_Largeur < Texte01_Right Then
-                                    Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                                     Texte01_Left += Texte01_Largeur
                                 Else
                                     Exit While
@@ -269,7 +269,7 @@ Public Class clsCheque_Recto_Imprimer
                             If rot_Texte <> " " Then
                                 rot_Zone = New RectangleF(Texte01_Left, rot_Zone.Y, ModConversion_Cm.ToMm(rot_BANQUE.BANQUE_MONTANT_LETTRE_02_Largeur), rot_Zone.Height)
                                 Texte01_Largeur = Largeur_Get(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e)
-                                Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                                 Texte01_Left += Texte01_Largeur
                             End If
                             iIndex += 1
@@ -279,7 +279,7 @@ Public Class clsCheque_Recto_Imprimer
                         rot_ZoneCM = New RectangleF(Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_X), Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_Y), Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_Largeur), Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_Hauteur))
                         rot_Zone = ModConversion_Cm.ToMm(rot_ZoneCM)
                         rot_Texte = rot_CHEQUE_SECURITE_Caractere & FromNombre(CHEQUE_Montant, rot_BANQUE.BANQUE_DEVISE_Entier, rot_BANQUE.BANQUE_DEVISE_Decimale) & rot_CHEQUE_SECURITE_Caractere
-                        Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
+                        ModImpression_Rotate90.Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
                     End If
                 End If
             End If
@@ -342,7 +342,7 @@ Public Class clsCheque_Recto_Imprimer
             If Opener.txtCHEQUE_BARRE_Texte.Text <> "" Then
                 rot_Zone = CHEQUE_Zone
                 rot_Texte = Opener.txtCHEQUE_BARRE_Texte.Text
-                Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Police, e, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Centre, eAlign_Y.Centre)
+                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Police, e, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Centre, eAlign_Y.Centre)
             End If
         End If
     End Sub

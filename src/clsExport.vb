@@ -284,7 +284,7 @@ Public Class clsExport
             Hauteur = 0
             If Tab.Rows(Print_Row).Visible Then
                 For Col = 0 To Colonnes.Length - 1
-                    Texte = Format(Tab.Item(Print_Row, Colonnes(Col).Col), Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).Format)
+                    Texte = Strings.Format(Tab.Item(Print_Row, Colonnes(Col).Col), Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).Format)
                     Dim Col_Hauteur As Single = Hauteur_Get(Texte, Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).Font, e, Colonnes(Col).Largeur, eAlign_X.Gauche)
                     If Col_Hauteur > Hauteur Then
                         Hauteur = Col_Hauteur
@@ -311,7 +311,7 @@ Public Class clsExport
                         If Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).DataType Is GetType(Boolean) Then
                             Texte = IIf(Tab.Item(Print_Row, Colonnes(Col).Col), "X", "")
                         Else
-                            Texte = Format(Tab.Item(Print_Row, Colonnes(Col).Col), Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).Format)
+                            Texte = Strings.Format(Tab.Item(Print_Row, Colonnes(Col).Col), Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).Format)
                         End If
                         Couleur = Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).ForeColor
                         Arr_Col = Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).TextAlign

@@ -222,7 +222,7 @@ Public Class frmLINKLABEL_Search
 
                 If .Rows.Count > .Rows.Fixed Then
                     ' The Tag holds the current ID. Val of a non-numeric Tag gives 0.
-                    Flexgrid.Selectionner(TabData, "ID", Val(Sender.Tag))
+                    Flexgrid.Selectionner(TabData, "ID", CLng(Val(Sender.Tag)))
                 End If
 
             Else

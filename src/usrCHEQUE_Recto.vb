@@ -350,6 +350,26 @@ Public Class usrCHEQUE_Recto
     End Property
 
     ''' <summary>
+    ''' Sizes the cheque and every zone from the bank's template, stored in cm and kept here in mm
+    ''' as the printer converts them, and takes the bank's currency names for the words.
+    ''' </summary>
+    Public Sub Dimension_Init(ByVal Data As BANQUE.ModBANQUE.sData)
+        Dim Mm = Function(Cm As Decimal) Conversion.Cm.ModConversion_Cm.ToMm(Cm)
+        Dim Zone = Function(X As Decimal, Y As Decimal, Largeur As Decimal, Hauteur As Decimal) New Rectangle(Mm(X), Mm(Y), Mm(Largeur), Mm(Hauteur))
+
+        CHEQUE_Size = New Size(Mm(Data.BANQUE_CHEQUE_Largeur), Mm(Data.BANQUE_CHEQUE_Hauteur))
+        ZONE_MONTANT_Lettre_01 = Zone(Data.BANQUE_MONTANT_LETTRE_01_X, Data.BANQUE_MONTANT_LETTRE_01_Y, Data.BANQUE_MONTANT_LETTRE_01_Largeur, Data.BANQUE_MONTANT_LETTRE_01_Hauteur)
+        ZONE_MONTANT_Lettre_02 = Zone(Data.BANQUE_MONTANT_LETTRE_02_X, Data.BANQUE_MONTANT_LETTRE_02_Y, Data.BANQUE_MONTANT_LETTRE_02_Largeur, Data.BANQUE_MONTANT_LETTRE_02_Hauteur)
+        ZONE_Ordre = Zone(Data.BANQUE_ORDRE_X, Data.BANQUE_ORDRE_Y, Data.BANQUE_ORDRE_Largeur, Data.BANQUE_ORDRE_Hauteur)
+        ZONE_MONTANT_Chiffre = Zone(Data.BANQUE_MONTANT_CHIFFRE_X, Data.BANQUE_MONTANT_CHIFFRE_Y, Data.BANQUE_MONTANT_CHIFFRE_Largeur, Data.BANQUE_MONTANT_CHIFFRE_Hauteur)
+        ZONE_Ville = Zone(Data.BANQUE_VILLE_X, Data.BANQUE_VILLE_Y, Data.BANQUE_VILLE_Largeur, Data.BANQUE_VILLE_Hauteur)
+        ZONE_Date = Zone(Data.BANQUE_DATE_X, Data.BANQUE_DATE_Y, Data.BANQUE_DATE_Largeur, Data.BANQUE_DATE_Hauteur)
+        ZONE_Signature = Zone(Data.BANQUE_SIGNATURE_X, Data.BANQUE_SIGNATURE_Y, Data.BANQUE_SIGNATURE_Largeur, Data.BANQUE_SIGNATURE_Hauteur)
+        DEVISE_Entier = Data.BANQUE_DEVISE_Entier
+        DEVISE_Decimale = Data.BANQUE_DEVISE_Decimale
+    End Sub
+
+    ''' <summary>
     ''' Every setter comes here. Invalidate only marks the control for repainting, so several
     ''' settings made in a row lead to a single paint.
     ''' </summary>

@@ -158,6 +158,17 @@ Public Class usrCHEQUE_Verso
     End Property
 
     ''' <summary>
+    ''' Sizes the cheque and the signature zone from the bank's template, stored in cm and kept
+    ''' here in mm as the printer converts them.
+    ''' </summary>
+    Public Sub Dimension_Init(ByVal Data As BANQUE.ModBANQUE.sData)
+        Dim Mm = Function(Cm As Decimal) Conversion.Cm.ModConversion_Cm.ToMm(Cm)
+
+        CHEQUE_Size = New Size(Mm(Data.BANQUE_CHEQUE_Largeur), Mm(Data.BANQUE_CHEQUE_Hauteur))
+        ZONE_Signature = New Rectangle(Mm(Data.BANQUE_SIGNATURE_X), Mm(Data.BANQUE_SIGNATURE_Y), Mm(Data.BANQUE_SIGNATURE_Largeur), Mm(Data.BANQUE_SIGNATURE_Hauteur))
+    End Sub
+
+    ''' <summary>
     ''' Only invalidates. Several setter calls in a row merge into one Paint.
     ''' </summary>
     Public Sub Actualiser()

@@ -14,7 +14,8 @@ Friend Module ModInternet
     Public Sub Naviguer(URL As String)
 
         Try
-            SD.Process.Start(URL)
+            ' Mono (Debian 6.8) ne passe pas une adresse à xdg-open : on l'appelle nous-mêmes.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then SD.Process.Start("xdg-open", URL) Else SD.Process.Start(URL)
         Catch ex As Exception
 
             MsgBox("Impossible d'ouvrir la page web '" & URL & "' : " & ex.Message)

@@ -148,7 +148,7 @@ Public Module ModVERSO
         ' The font is rebuilt from the stored name, size and style, since the table holds those
         ' three values rather than a Font.
         Main.UsrCHEQUE_Verso_Apercu.Verso_Police = New Font(Data.VERSO_Police_Nom, Data.VERSO_Police_Taille, Data.VERSO_Police_Style)
-        Main.UsrCHEQUE_Verso_Apercu.Verso_Couleur = Color.Black
+        Main.UsrCHEQUE_Verso_Apercu.Verso_Couleur = Data.VERSO_Couleur
         Main.txtVERSO_Content.Text = Data.VERSO_Content
 
         ' Alignment is applied by calling the main form's click handlers with the matching button

@@ -1,0 +1,41 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmORDRE_Gestion
+    Inherits System.Windows.Forms.Form
+
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.tabListing = New C1.Win.C1FlexGrid.C1FlexGrid With {.Location = New Point(8, 8), .Size = New Size(300, 280), .AllowEditing = False, _
+                            .SelectionMode = C1.Win.C1FlexGrid.SelectionModeEnum.Row, .ExtendLastCol = True}
+        Me.tabListing.Cols.Add.Name = "ORDRE_ID"
+        Me.tabListing.Cols("ORDRE_ID").Visible = False
+        Me.tabListing.Cols.Add.Name = "ORDRE_Nom"
+        Me.tabListing.Cols("ORDRE_Nom").Caption = "Nom"
+        Me.cmdAjouter = New Button With {.Text = "Ajouter", .Location = New Point(316, 8), .Width = 90}
+        Me.cmdModifier = New Button With {.Text = "Modifier", .Location = New Point(316, 38), .Width = 90}
+        Me.cmdSupprimer = New Button With {.Text = "Supprimer", .Location = New Point(316, 68), .Width = 90}
+        Me.cmdFermer = New Button With {.Text = "Fermer", .Location = New Point(316, 265), .Width = 90, .DialogResult = DialogResult.Cancel}
+        Me.SuspendLayout()
+        Me.Controls.AddRange(New Control() {Me.tabListing, Me.cmdAjouter, Me.cmdModifier, Me.cmdSupprimer, Me.cmdFermer})
+        Me.CancelButton = Me.cmdFermer
+        Me.ClientSize = New Size(414, 296)
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.StartPosition = FormStartPosition.CenterParent
+        Me.Text = "Bénéficiaires"
+        Me.ResumeLayout(False)
+    End Sub
+
+    Friend WithEvents tabListing As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents cmdAjouter As Button
+    Friend WithEvents cmdModifier As Button
+    Friend WithEvents cmdSupprimer As Button
+    Friend WithEvents cmdFermer As Button
+End Class

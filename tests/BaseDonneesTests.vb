@@ -1,0 +1,133 @@
+Imports System.IO
+Imports MimeNex
+Imports Xunit.Abstractions
+
+<Assembly: TestFramework("MimeNex.Tests.BaseDonneesCadre", "MimeNex.Tests")>
+
+''' <summary>
+''' Runs before any test. Under dotnet test, DataFolderGet falls back to LocalApplicationData, which
+''' Mono reads from XDG_DATA_HOME: pointed at an emptied folder beside the tests that gets a copy of
+''' the base the build laid there, every run starts from a fresh base.
+''' </summary>
+Public Class BaseDonneesCadre
+    Inherits Sdk.XunitTestFramework
+
+    Public Sub New(ByVal Sink As IMessageSink)
+        MyBase.New(Sink)
+        Dim Racine As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DonneesTests")
+        If Directory.Exists(Racine) Then Directory.Delete(Racine, True)
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Racine)
+        Dim Dossier As String = Fichiers.ModFichier.DataFolderGet().Replace("\", "/")
+        Directory.CreateDirectory(Dossier)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "base.mdb"), Dossier & Variables.ModVariables.DATABASE_Path.Replace("\", "/"))
+    End Sub
+End Class
+
+Public Class BaseDonneesTests
+
+    <Fact>
+    Public Sub Banque_Inseree_Puis_Relue_Avec_Son_Identifiant_Et_Sa_Date()
+        Dim DB As New ClsDatabase_Access_2003
+        Dim Data As BANQUE.sData = BANQUE.ModBANQUE.Init()
+        Data.BANQUE_Nom = "Crédit de l'Ouest"
+        Data.BANQUE_CHEQUE_Num_Last = 42
+        Data.BANQUE_CHEQUE_Largeur = 17.5D
+        Data.BANQUE_WEB_Date = New Date(2024, 3, 9, 15, 4, 5)
+        Data = BANQUE.ModBANQUE.Memoriser(Data, DB)
+        Dim Copie As BANQUE.sData = Data
+        Copie.BANQUE_ID = 0
+        Dim Suivant As Long = BANQUE.ModBANQUE.Memoriser(Copie, DB).BANQUE_ID
+
+        Dim Lu As BANQUE.sData = BANQUE.ModBANQUE.Init(Data.BANQUE_ID, DB)
+        DB.Dispose()
+
+        Assert.True(Data.BANQUE_ID > 0)
+        Assert.True(Suivant > Data.BANQUE_ID)
+        Assert.Equal(DialogResult.OK, Lu.Result)
+        Assert.Equal("Crédit de l'Ouest", Lu.BANQUE_Nom)
+        Assert.Equal(42, Lu.BANQUE_CHEQUE_Num_Last)
+        Assert.Equal(17.5D, Lu.BANQUE_CHEQUE_Largeur)
+        Assert.Equal(New Date(2024, 3, 9, 15, 4, 5), Lu.BANQUE_WEB_Date)
+    End Sub
+
+    <Fact>
+    Public Sub Parametres_Gardent_Apostrophe_Et_Signes_Jet()
+        Dim DB As New ClsDatabase_Access_2003
+        Dim Nom As String = "L'Épicerie ? #2024-01-01 00:00:00# & Cie"
+        DB.SQL = "INSERT INTO HISTORIQUE (BANQUE_ID, HISTORIQUE_Date, HISTORIQUE_Ordre, HISTORIQUE_Montant) VALUES (?, ?, ?, ?)"
+        DB.Parametres.Add(7)
+        DB.Parametres.Add(New Date(2023, 12, 31, 23, 59, 58))
+        DB.Parametres.Add(Nom)
+        DB.Parametres.Add(1234.56D)
+        Dim ID As Long = DB.Insert("HISTORIQUE")
+
+        DB.SQL = "SELECT * FROM HISTORIQUE WHERE HISTORIQUE_ID=? AND HISTORIQUE_Ordre=?"
+        DB.Parametres.Add(ID)
+        DB.Parametres.Add(Nom)
+        DB.Reader()
+        Assert.True(DB.Reader_Next())
+        Assert.Equal(Nom, CStr(DB.Read("HISTORIQUE_Ordre")))
+        Assert.Equal(New Date(2023, 12, 31, 23, 59, 58), CDate(DB.Read("HISTORIQUE_Date")))
+        Assert.Equal(1234.56D, CDec(DB.Read("HISTORIQUE_Montant")))
+        DB.Reader_Close()
+        DB.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Top_Limite_Le_Nombre_De_Lignes()
+        Dim DB As New ClsDatabase_Access_2003
+        Dim IDs As New List(Of Integer)
+        DB.SQL = "SELECT TOP 2 CONFIG_INT_ID FROM CONFIG_INT WHERE CONFIG_INT_ID>=0 ORDER BY CONFIG_INT_ID DESC;"
+        DB.Reader()
+        While DB.Reader_Next()
+            IDs.Add(CInt(DB.Read(0)))
+        End While
+        DB.Reader_Close()
+        DB.SQL = "INSERT INTO ORDRE (ORDRE_Nom) VALUES (?)"
+        DB.Parametres.Add("Durand")
+        Dim ID As Long = DB.Insert("ORDRE")
+        Dim Utilise As Boolean = Database.ModDatabase_Access.Is_Utiliser("ORDRE", "ORDRE_ID", ID, "ORDER BY ORDRE_Nom", DB)
+        Dim Absent As Boolean = Database.ModDatabase_Access.Is_Utiliser("ORDRE", "ORDRE_ID", ID + 1000, "", DB)
+        DB.Dispose()
+
+        Assert.Equal({11, 10}, IDs.ToArray())
+        Assert.True(Utilise)
+        Assert.False(Absent)
+    End Sub
+
+    <Fact>
+    Public Sub Classeur_Relit_Le_Xls_Ecrit_Et_Un_Xlsx()
+        Dim Xls As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".xls")
+        Dim Xlsx As String = Path.ChangeExtension(Xls, ".xlsx")
+        Dim Livre As New C1.C1Excel.C1XLBook()
+        Livre.Sheets(0)(0, 0).Value = "Dupont"
+        Livre.Sheets(0)(0, 1).Value = 12.5D
+        Livre.Save(Xls)
+        Livre.Dispose()
+        Dim Npoi As New NPOI.XSSF.UserModel.XSSFWorkbook()
+        Npoi.CreateSheet("Feuil1").CreateRow(0).CreateCell(0).SetCellValue("Martin")
+        Npoi.GetSheetAt(0).GetRow(0).CreateCell(1).SetCellValue(7.25)
+        Using Flux As New FileStream(Xlsx, FileMode.Create)
+            Npoi.Write(Flux)
+        End Using
+
+        Dim Noms As New List(Of String), Montants As New List(Of Decimal)
+        For Each Fichier As String In {Xls, Xlsx}
+            Livre = New C1.C1Excel.C1XLBook()
+            Livre.Load(Fichier)
+            Dim Feuille As C1.C1Excel.XLSheet = Livre.Sheets(0)
+            Noms.Add(CStr(Feuille(0, 0).Value) & CStr(Feuille(1, 0).Value))
+            Montants.Add(Nombre.ModNombre.FromString(CStr(Feuille(0, 1).Value), False))
+            Livre.Dispose()
+        Next
+        File.WriteAllText(Xls, "pas un classeur")
+        Livre = New C1.C1Excel.C1XLBook()
+        Assert.ThrowsAny(Of Exception)(Sub() Livre.Load(Xls))
+        File.Delete(Xls)
+        File.Delete(Xlsx)
+
+        Assert.Equal({"Dupont", "Martin"}, Noms.ToArray())
+        Assert.Equal({12.5D, 7.25D}, Montants.ToArray())
+    End Sub
+
+End Class

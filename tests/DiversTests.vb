@@ -1,0 +1,123 @@
+Imports System.IO
+Imports System.Reflection
+Imports C1.Win.C1FlexGrid
+
+Public Class DiversTests
+
+    <Fact>
+    Public Sub Historique_Memoriser_puis_Init_rend_la_ligne()
+        Dim Data As HISTORIQUE.sData = HISTORIQUE.ModHISTORIQUE.Init()
+        Data.BANQUE_ID = 7 : Data.UTILISATEUR_ID = 3 : Data.HISTORIQUE_Num = 1234567
+        Data.HISTORIQUE_Date = New Date(2024, 5, 17, 10, 30, 0)
+        Data.HISTORIQUE_Ordre = "Dupont l'Aîné" : Data.HISTORIQUE_Montant = 1234.56D
+        HISTORIQUE.ModHISTORIQUE.Memoriser(Data)
+
+        Dim Lu As HISTORIQUE.sData = HISTORIQUE.ModHISTORIQUE.Init(Data.HISTORIQUE_ID)
+        Assert.Equal(DialogResult.OK, Lu.Result)
+        Assert.Equal(Data.HISTORIQUE_ID, Lu.HISTORIQUE_ID)
+        Assert.Equal(7L, Lu.BANQUE_ID) : Assert.Equal(3L, Lu.UTILISATEUR_ID)
+        Assert.Equal(Data.HISTORIQUE_Date, Lu.HISTORIQUE_Date)
+        Assert.Equal(1234567, Lu.HISTORIQUE_Num)
+        Assert.Equal("Dupont l'Aîné", Lu.HISTORIQUE_Ordre)
+        Assert.Equal(1234.56D, Lu.HISTORIQUE_Montant)
+        Assert.False(Lu.HISTORIQUE_Inactif)
+        ' Un ID inconnu rend la structure vide, Result à Cancel.
+        Assert.Equal(DialogResult.Cancel, HISTORIQUE.ModHISTORIQUE.Init(-1).Result)
+    End Sub
+
+    <Fact>
+    Public Sub Pop_up_filtre_puis_selectionne_une_banque()
+        Dim Jeton As String = Guid.NewGuid.ToString("N").Substring(0, 8)
+        Dim Ids(1) As Long
+        For i As Integer = 0 To 1
+            Dim Banque As BANQUE.sData = BANQUE.ModBANQUE.Init()
+            Banque.BANQUE_Nom = {"Zèbre ", "Yack "}(i) & Jeton
+            Ids(i) = BANQUE.ModBANQUE.Memoriser(Banque).BANQUE_ID
+        Next
+        Dim Lien As New LinkLabel With {.Text = "", .Tag = ""}
+        Dim F As New frmLINKLABEL_Search
+        F.Init(Lien, "BANQUE")
+        Dim Grille As C1FlexGrid = CType(F.Controls.Find("TabData", True)(0), C1FlexGrid)
+        Dim Saisie As Control = F.Controls.Find("txtRechercher", True)(0)
+
+        Saisie.Text = "zèbre " & Jeton
+        Taper(Saisie, Keys.E)
+        Dim Visibles As Integer = 0
+        For r As Integer = 0 To Grille.Rows.Count - 1
+            If Grille.Rows(r).Visible Then Visibles += 1
+        Next
+        Assert.Equal(1, Visibles)
+
+        Taper(Saisie, Keys.Enter)
+        Assert.Equal("Zèbre " & Jeton, Lien.Text)
+        Assert.Equal(CStr(Ids(0)), Lien.Tag)
+        Assert.Equal(LinkSearch.eResult.Selection, F.Result)
+        F.Dispose()
+    End Sub
+
+    ''' <summary>Lève KeyUp sur la zone de saisie, comme une touche relâchée.</summary>
+    Private Sub Taper(ByVal Saisie As Control, ByVal Touche As Keys)
+        GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Saisie, {New KeyEventArgs(Touche)})
+    End Sub
+
+    <Fact>
+    Public Sub Export_PDF_et_Excel_ecrivent_les_lignes()
+        Dim Grille As New C1FlexGrid
+        Dim Col As Column = Grille.Cols.Add : Col.Name = "Ordre" : Col.Caption = "Ordre"
+        Col = Grille.Cols.Add : Col.Name = "Montant" : Col.Caption = "Montant" : Col.DataType = GetType(Decimal)
+        Grille.Rows.Count = Grille.Rows.Fixed + 2
+        Grille(Grille.Rows.Fixed, "Ordre") = "Durand" : Grille(Grille.Rows.Fixed, "Montant") = 12.5D
+        Grille(Grille.Rows.Fixed + 1, "Ordre") = "Martin" : Grille(Grille.Rows.Fixed + 1, "Montant") = 40D
+        Dim Export As New clsExport(Grille, True, True)
+        Export.Titre = "Historique"
+        Dim Pdf As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".pdf")
+        Dim Xls As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".xls")
+
+        Export.PDF(Pdf, False)
+        Assert.StartsWith("%PDF", File.ReadAllText(Pdf))
+
+        Export.Excel(Xls, False)
+        Dim Classeur As New C1.C1Excel.C1XLBook
+        Classeur.Load(Xls)
+        Dim Textes As New List(Of String)
+        For r As Integer = 0 To 6
+            For c As Integer = 0 To 1
+                Textes.Add(CStr(Classeur.Sheets(0)(r, c).Value))
+            Next
+        Next
+        Assert.Contains("Historique", Textes) : Assert.Contains("Montant", Textes)
+        Assert.Contains("Durand", Textes) : Assert.Contains("Martin", Textes) : Assert.Contains("40", Textes)
+        File.Delete(Pdf) : File.Delete(Xls)
+    End Sub
+
+End Class
+
+''' <summary>La restauration réécrit base.mdb : ces tests passent seuls, après les autres.</summary>
+<CollectionDefinition("Sauvegarde", DisableParallelization:=True)>
+Public Class SauvegardeCollection
+End Class
+
+<Collection("Sauvegarde")>
+Public Class SauvegardeTests
+
+    <Fact>
+    Public Sub Sauvegarde_puis_Restauration_rend_le_dossier_des_donnees()
+        Dim Dossier As String = Fichiers.ModFichier.DataFolderGet()
+        Dim Temoin As String = Dossier & "\temoin.txt"
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & "." & Variables.ModVariables.SAUVEGARDE_Extension)
+        File.WriteAllText(Temoin, "avant")
+
+        Sauvegarde.ModSauvegarde.Sauvegarder(Fichier)
+        File.WriteAllText(Temoin, "après")
+        Sauvegarde.ModSauvegarde.Restaurer(Fichier)
+        Assert.Equal("avant", File.ReadAllText(Temoin))
+
+        ' Tout le dossier est dans la sauvegarde, chiffré par le mot de passe.
+        Dim Zip As New ICSharpCode.SharpZipLib.Zip.ZipFile(Fichier)
+        Assert.NotNull(Zip.GetEntry("base.mdb"))
+        Assert.True(Zip.GetEntry("base.mdb").IsCrypted)
+        Zip.Close()
+        File.Delete(Temoin) : File.Delete(Fichier)
+    End Sub
+
+End Class

@@ -493,7 +493,7 @@ Public Class clsZip
 
   Private Function EstDansDossier(ByVal Dossier As String, ByVal Chemin As String) As Boolean
     Dim Base As String = Path.GetFullPath(Dossier)
-    If Not Base.EndsWith("\") Then Base &= "\"
+    If Not Base.EndsWith("\") AndAlso Not Base.EndsWith("/") Then Base &= "\"
     Return Path.GetFullPath(Chemin).StartsWith(Base, StringComparison.OrdinalIgnoreCase)
   End Function
 

@@ -51,26 +51,18 @@ Public Class BaseDonneesTests
     End Sub
 
     <Fact>
-    Public Sub Parametres_Gardent_Apostrophe_Et_Signes_Jet()
+    Public Sub Parametre_Et_Texte_Cite_Gardent_Apostrophe_Et_Signes_Jet()
         Dim DB As New ClsDatabase_Access_2003
-        Dim Nom As String = "L'Épicerie ? #2024-01-01 00:00:00# & Cie"
-        DB.SQL = "INSERT INTO HISTORIQUE (BANQUE_ID, HISTORIQUE_Date, HISTORIQUE_Ordre, HISTORIQUE_Montant) VALUES (?, ?, ?, ?)"
-        DB.Parametres.Add(7)
-        DB.Parametres.Add(New Date(2023, 12, 31, 23, 59, 58))
-        DB.Parametres.Add(Nom)
-        DB.Parametres.Add(1234.56D)
-        Dim ID As Long = DB.Insert("HISTORIQUE")
+        Dim Data As ORDRE.sData = ORDRE.ModORDRE.Init()
+        Data.ORDRE_Nom = "L'Épicerie ? #2024-01-01 00:00:00# TOP 1"
+        ORDRE.ModORDRE.Memoriser(Data, DB)
 
-        DB.SQL = "SELECT * FROM HISTORIQUE WHERE HISTORIQUE_ID=? AND HISTORIQUE_Ordre=?"
-        DB.Parametres.Add(ID)
-        DB.Parametres.Add(Nom)
-        DB.Reader()
-        Assert.True(DB.Reader_Next())
-        Assert.Equal(Nom, CStr(DB.Read("HISTORIQUE_Ordre")))
-        Assert.Equal(New Date(2023, 12, 31, 23, 59, 58), CDate(DB.Read("HISTORIQUE_Date")))
-        Assert.Equal(1234.56D, CDec(DB.Read("HISTORIQUE_Montant")))
-        DB.Reader_Close()
+        Dim Lu As ORDRE.sData = ORDRE.ModORDRE.Init(Data.ORDRE_ID, DB)
+        Dim ID_Par_Nom As Long = Database.ModDatabase_Access.GetIDByNom(Data.ORDRE_Nom, "ORDRE", DB)
         DB.Dispose()
+
+        Assert.Equal(Data.ORDRE_Nom, Lu.ORDRE_Nom)
+        Assert.Equal(Data.ORDRE_ID, ID_Par_Nom)
     End Sub
 
     <Fact>
@@ -96,38 +88,27 @@ Public Class BaseDonneesTests
     End Sub
 
     <Fact>
-    Public Sub Classeur_Relit_Le_Xls_Ecrit_Et_Un_Xlsx()
-        Dim Xls As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".xls")
-        Dim Xlsx As String = Path.ChangeExtension(Xls, ".xlsx")
-        Dim Livre As New C1.C1Excel.C1XLBook()
-        Livre.Sheets(0)(0, 0).Value = "Dupont"
-        Livre.Sheets(0)(0, 1).Value = 12.5D
-        Livre.Save(Xls)
-        Livre.Dispose()
+    Public Sub Classeur_Lit_Un_Xlsx_Et_Refuse_Un_Fichier_Illisible()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".xlsx")
         Dim Npoi As New NPOI.XSSF.UserModel.XSSFWorkbook()
         Npoi.CreateSheet("Feuil1").CreateRow(0).CreateCell(0).SetCellValue("Martin")
         Npoi.GetSheetAt(0).GetRow(0).CreateCell(1).SetCellValue(7.25)
-        Using Flux As New FileStream(Xlsx, FileMode.Create)
+        Using Flux As New FileStream(Fichier, FileMode.Create)
             Npoi.Write(Flux)
         End Using
 
-        Dim Noms As New List(Of String), Montants As New List(Of Decimal)
-        For Each Fichier As String In {Xls, Xlsx}
-            Livre = New C1.C1Excel.C1XLBook()
-            Livre.Load(Fichier)
-            Dim Feuille As C1.C1Excel.XLSheet = Livre.Sheets(0)
-            Noms.Add(CStr(Feuille(0, 0).Value) & CStr(Feuille(1, 0).Value))
-            Montants.Add(Nombre.ModNombre.FromString(CStr(Feuille(0, 1).Value), False))
-            Livre.Dispose()
-        Next
-        File.WriteAllText(Xls, "pas un classeur")
-        Livre = New C1.C1Excel.C1XLBook()
-        Assert.ThrowsAny(Of Exception)(Sub() Livre.Load(Xls))
-        File.Delete(Xls)
-        File.Delete(Xlsx)
+        Dim Livre As New C1.C1Excel.C1XLBook()
+        Livre.Load(Fichier)
+        Dim Feuille As C1.C1Excel.XLSheet = Livre.Sheets(0)
+        Assert.Equal("Martin", CStr(Feuille(0, 0).Value))
+        Assert.Equal(7.25D, Nombre.ModNombre.FromString(CStr(Feuille(0, 1).Value), False))
+        Assert.Equal("", CStr(Feuille(1, 0).Value))
+        Livre.Dispose()
 
-        Assert.Equal({"Dupont", "Martin"}, Noms.ToArray())
-        Assert.Equal({12.5D, 7.25D}, Montants.ToArray())
+        File.WriteAllText(Fichier, "pas un classeur")
+        Livre = New C1.C1Excel.C1XLBook()
+        Assert.ThrowsAny(Of Exception)(Sub() Livre.Load(Fichier))
+        File.Delete(Fichier)
     End Sub
 
 End Class

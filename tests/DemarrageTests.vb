@@ -46,8 +46,8 @@ Public Class DemarrageTests
         Assert.True(Licence.ModLicence.Demo_Is())
         Assert.Equal(Config.Str.ModConfig_Str.Get_Valeur(Config.Str.eID.CHEQUE_Ville), Main.txtCHEQUE_Ville.Text)
         Assert.Equal(Config.Str.ModConfig_Str.Get_Valeur(Config.Str.eID.VERSO_Content), Main.UsrCHEQUE_Verso_Apercu.Verso_Content)
-        Assert.Equal(Config.Str.ModConfig_Str.Get_Valeur(Config.Str.eID.RECTO_Police_Nom), Main.usrCHEQUE_Recto_Apercu.RECTO_Police.Name)
-        Assert.Equal(CSng(Config.Dec.ModConfig_Dec.Get_Valeur(Config.Dec.eID.RECTO_Police_Taille)), Main.usrCHEQUE_Recto_Apercu.RECTO_Police.Size)
+        Assert.Equal(New Font(Config.Str.ModConfig_Str.Get_Valeur(Config.Str.eID.RECTO_Police_Nom), CSng(Config.Dec.ModConfig_Dec.Get_Valeur(Config.Dec.eID.RECTO_Police_Taille)),
+                              CType(Config.Int.ModConfig_Int.Get_Valeur(Config.Int.eID.RECTO_Police_Style), FontStyle)), Main.usrCHEQUE_Recto_Apercu.RECTO_Police)
         ' Lettres A à Z, précédées de "Aucune" (-1) pour la colonne du verso.
         Assert.Equal(26, Main.cmbEXCEL_CHEQUE_COL_Ordre.Items.Count)
         Assert.Equal(-1L, CType(Main.cmbEXCEL_CHEQUE_COL_Verso.Items(0), ClsItem).ID)

@@ -30,9 +30,9 @@ Public Class DiversTests
         Dim Jeton As String = Guid.NewGuid.ToString("N").Substring(0, 8)
         Dim Ids(1) As Long
         For i As Integer = 0 To 1
-            Dim Banque As BANQUE.sData = BANQUE.ModBANQUE.Init()
-            Banque.BANQUE_Nom = {"Zèbre ", "Yack "}(i) & Jeton
-            Ids(i) = BANQUE.ModBANQUE.Memoriser(Banque).BANQUE_ID
+            Dim Donnee As BANQUE.sData = BANQUE.ModBANQUE.Init()
+            Donnee.BANQUE_Nom = {"Zèbre ", "Yack "}(i) & Jeton
+            Ids(i) = BANQUE.ModBANQUE.Memoriser(Donnee).BANQUE_ID
         Next
         Dim Lien As New LinkLabel With {.Text = "", .Tag = ""}
         Dim F As New frmLINKLABEL_Search
@@ -62,7 +62,7 @@ Public Class DiversTests
 
     <Fact>
     Public Sub Export_PDF_et_Excel_ecrivent_les_lignes()
-        Dim Grille As New C1FlexGrid
+        Dim Grille As New C1FlexGrid With {.Size = New Size(400, 200)}
         Dim Col As Column = Grille.Cols.Add : Col.Name = "Ordre" : Col.Caption = "Ordre"
         Col = Grille.Cols.Add : Col.Name = "Montant" : Col.Caption = "Montant" : Col.DataType = GetType(Decimal)
         Grille.Rows.Count = Grille.Rows.Fixed + 2

@@ -1,6 +1,3 @@
-' Les tests (MimeNex.Tests) pilotent les contrôles et modules Friend.
-<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("MimeNex.Tests")>
-
 Namespace My
 
     Partial Friend Class MyApplication

@@ -30,7 +30,7 @@ Partial Class frmBANQUE_Gestion
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Gabarits de banque"
         Me.ResumeLayout(False)
     End Sub

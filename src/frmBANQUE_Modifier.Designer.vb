@@ -66,7 +66,7 @@ Partial Class frmBANQUE_Modifier
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Gabarit de banque"
         Me.ResumeLayout(False)
     End Sub

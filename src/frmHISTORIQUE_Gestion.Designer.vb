@@ -24,7 +24,7 @@ Partial Class frmHISTORIQUE_Gestion
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Historique des chèques imprimés"
         Me.ResumeLayout(False)
     End Sub

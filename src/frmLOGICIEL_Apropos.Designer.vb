@@ -25,7 +25,7 @@ Partial Class frmLOGICIEL_Apropos
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.ShowInTaskbar = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "A propos"
         Me.ResumeLayout(False)
     End Sub

@@ -28,7 +28,7 @@ Partial Class frmORDRE_Gestion
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Bénéficiaires"
         Me.ResumeLayout(False)
     End Sub

@@ -23,7 +23,7 @@ Partial Class frmORDRE_Modifier
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Bénéficiaire"
         Me.ResumeLayout(False)
     End Sub

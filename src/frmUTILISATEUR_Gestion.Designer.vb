@@ -31,7 +31,7 @@ Partial Class frmUTILISATEUR_Gestion
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Utilisateurs"
         Me.ResumeLayout(False)
     End Sub

@@ -28,7 +28,7 @@ Partial Class frmUTILISATEUR_Modifier
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Utilisateur"
         Me.ResumeLayout(False)
     End Sub

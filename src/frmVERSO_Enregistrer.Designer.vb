@@ -23,7 +23,7 @@ Partial Class frmVERSO_Enregistrer
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Enregistrer le modèle de verso"
         Me.ResumeLayout(False)
     End Sub

@@ -28,7 +28,7 @@ Partial Class frmVERSO_Ouvrir
         Me.FormBorderStyle = FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.StartPosition = FormStartPosition.CenterParent
+        Me.StartPosition = FormStartPosition.CenterScreen
         Me.Text = "Ouvrir un modèle de verso"
         Me.ResumeLayout(False)
     End Sub

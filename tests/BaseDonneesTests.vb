@@ -102,7 +102,7 @@ Public Class BaseDonneesTests
         Dim Feuille As C1.C1Excel.XLSheet = Livre.Sheets(0)
         Assert.Equal("Martin", CStr(Feuille(0, 0).Value))
         Assert.Equal(7.25D, Nombre.ModNombre.FromString(CStr(Feuille(0, 1).Value), False))
-        Assert.Equal("", CStr(Feuille(1, 0).Value))
+        Assert.True(CStr(Feuille(1, 0).Value) = "")
         Livre.Dispose()
 
         File.WriteAllText(Fichier, "pas un classeur")

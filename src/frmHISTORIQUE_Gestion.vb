@@ -43,9 +43,9 @@ Public Class frmHISTORIQUE_Gestion
         tabListing.AutoSizeCols()
     End Sub
 
-    ''' <summary>Export de la liste, en paysage, colonnes calculées d'après la grille.</summary>
+    ''' <summary>Export de la liste, en portrait (l'aperçu de Mono ignore le paysage), colonnes calculées d'après la grille.</summary>
     Private Function Export() As clsExport
-        Export = New clsExport(tabListing, True, True)
+        Export = New clsExport(tabListing, False, True)
         Export.Titre = "Historique des chèques imprimés"
     End Function
 

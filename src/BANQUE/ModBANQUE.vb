@@ -419,7 +419,7 @@ Public Module ModBANQUE
 
         i = ModEntier.FromString(Valeur, True)
         i = i - 1
-        If i = 0 Then
+        If i < 1 Then
             i = 1
         End If
         CHEQUE_Num_Decrementer = CStr(i)

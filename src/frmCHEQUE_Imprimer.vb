@@ -34,7 +34,10 @@ Public Class frmCHEQUE_Imprimer
     End Sub
 
     Private Sub Ajouter(ByVal Grille As C1.Win.C1FlexGrid.C1FlexGrid, ByVal VERSO_Unique As Boolean)
-        For Row As Integer = Grille.Rows.Fixed To Grille.Rows.Count - 1
+        ' With AllowAddNew the last row is the empty new-row line, not a cheque.
+        Dim Derniere As Integer = Grille.Rows.Count - 1
+        If Grille.AllowAddNew Then Derniere -= 1
+        For Row As Integer = Grille.Rows.Fixed To Derniere
             Ajouter(CStr(Grille(Row, "CHEQUE_Ordre")), CDec(Grille(Row, "CHEQUE_Montant")), If(VERSO_Unique, Opener.txtVERSO_Content.Text, CStr(Grille(Row, "CHEQUE_Verso"))))
         Next
     End Sub

@@ -60,6 +60,19 @@ Public Class DiversTests
         GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Saisie, {New KeyEventArgs(Touche)})
     End Sub
 
+End Class
+
+''' <summary>
+''' Ces tests passent seuls, après les autres : la restauration réécrit base.mdb, et la liste des
+''' imprimantes de Mono (PrintingServicesUnix) se remplit mal sous deux fils à la fois.
+''' </summary>
+<CollectionDefinition("Seuls", DisableParallelization:=True)>
+Public Class SeulsCollection
+End Class
+
+<Collection("Seuls")>
+Public Class SeulsTests
+
     <Fact>
     Public Sub Export_PDF_et_Excel_ecrivent_les_lignes()
         Dim Grille As New C1FlexGrid With {.Size = New Size(400, 200)}
@@ -68,7 +81,7 @@ Public Class DiversTests
         Grille.Rows.Count = Grille.Rows.Fixed + 2
         Grille(Grille.Rows.Fixed, "Ordre") = "Durand" : Grille(Grille.Rows.Fixed, "Montant") = 12.5D
         Grille(Grille.Rows.Fixed + 1, "Ordre") = "Martin" : Grille(Grille.Rows.Fixed + 1, "Montant") = 40D
-        Dim Export As New clsExport(Grille, True, True)
+        Dim Export As New clsExport(Grille, False, True)
         Export.Titre = "Historique"
         Dim Pdf As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".pdf")
         Dim Xls As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".xls")
@@ -89,16 +102,6 @@ Public Class DiversTests
         Assert.Contains("Durand", Textes) : Assert.Contains("Martin", Textes) : Assert.Contains("40", Textes)
         File.Delete(Pdf) : File.Delete(Xls)
     End Sub
-
-End Class
-
-''' <summary>La restauration réécrit base.mdb : ces tests passent seuls, après les autres.</summary>
-<CollectionDefinition("Sauvegarde", DisableParallelization:=True)>
-Public Class SauvegardeCollection
-End Class
-
-<Collection("Sauvegarde")>
-Public Class SauvegardeTests
 
     <Fact>
     Public Sub Sauvegarde_puis_Restauration_rend_le_dossier_des_donnees()

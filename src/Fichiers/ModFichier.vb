@@ -7,7 +7,8 @@ Namespace Fichiers
             Try
                 ' Process.Start opens the file with its associated program. A failure shows a
                 ' message instead of throwing.
-                System.Diagnostics.Process.Start(Fichier)
+                ' Mono ne confie pas un document à xdg-open : on l'appelle nous-mêmes (un .exe est lancé tel quel).
+                If Environment.OSVersion.Platform = PlatformID.Unix AndAlso Not Fichier.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then System.Diagnostics.Process.Start("xdg-open", """" & Fichier & """") Else System.Diagnostics.Process.Start(Fichier)
             Catch ex As Exception
                 MsgBox("Impossible d'ouvrir le fichier '" & Fichier & "' : " & ex.Message)
             End Try

@@ -160,13 +160,47 @@ Public Module ModImpression
         Dim Rect As New SD.RectangleF(X, Y, Largeur, Hauteur)
 
 
-        e.Graphics.DrawString(Valeur, Police, New SD.SolidBrush(Couleur), Rect, Sf)
+        Texte_Mm(e.Graphics, Valeur, Police, Rect, Sf, New SD.SolidBrush(Couleur))
 
         Sf.Dispose()
         Sf = Nothing
         Rect = Nothing
 
         Return Hauteur
+    End Function
+
+    ''' <summary>
+    ''' Draws Valeur in Zone with Pinceau, or measures it within Zone.Size when Pinceau is Nothing.
+    ''' </summary>
+    ' Mono's libgdiplus ignores the page unit for text: on a Millimeter graphics it loses or misplaces
+    ' it and measures in 96-dpi pixels, with no 1/3 em padding (so the trailing space is counted
+    ' instead). There text is laid out in those pixels and drawn in the surface's own unit.
+    Friend Function Texte_Mm(ByVal G As SD.Graphics, ByVal Valeur As String, ByVal Police As SD.Font, ByVal Zone As SD.RectangleF, ByVal Sf As SD.StringFormat, Optional ByVal Pinceau As SD.Brush = Nothing, Optional ByRef Caracteres As Integer = 0, Optional ByRef Lignes As Integer = 0) As SD.SizeF
+        Dim Mono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+        If Mono AndAlso Sf Is Nothing AndAlso Pinceau Is Nothing Then Sf = New SD.StringFormat(SD.StringFormatFlags.MeasureTrailingSpaces)
+        Dim Px As Single = If(Mono AndAlso G.PageUnit = SD.GraphicsUnit.Millimeter, 96 / 25.4F, 1)
+        If Pinceau Is Nothing Then
+            Dim Taille As SD.SizeF = G.MeasureString(Valeur, Police, New SD.SizeF(Zone.Width * Px, Zone.Height * Px), Sf, Caracteres, Lignes)
+            Return New SD.SizeF(Taille.Width / Px, Taille.Height / Px)
+        End If
+        If Px = 1 Then
+            G.DrawString(Valeur, Police, Pinceau, Zone, Sf)
+            Return Zone.Size
+        End If
+        Dim Etat As SDD.GraphicsState = G.Save()
+        G.PageUnit = SD.GraphicsUnit.Pixel
+        Dim Hauteur As Single = Police.GetHeight(G)
+        G.PageUnit = SD.GraphicsUnit.Display
+        ' Display is a pixel on a bitmap and 1/100 inch on a printer, whose own unit is the point.
+        Dim Imprimante As Boolean = Police.GetHeight(G) <> Hauteur
+        Dim K As Single = If(Imprimante, 72, G.DpiX) / 25.4F
+        G.PageUnit = If(Imprimante, SD.GraphicsUnit.Point, SD.GraphicsUnit.Pixel)
+        ' Pixels to millimetres, the caller's transform, then millimetres to the surface's unit.
+        G.ScaleTransform(1 / Px, 1 / Px, SDD.MatrixOrder.Prepend)
+        G.ScaleTransform(K, K, SDD.MatrixOrder.Append)
+        G.DrawString(Valeur, Police, Pinceau, New SD.RectangleF(Zone.X * Px, Zone.Y * Px, Zone.Width * Px, Zone.Height * Px), Sf)
+        G.Restore(Etat)
+        Return Zone.Size
     End Function
 
 #End Region
@@ -198,7 +232,7 @@ Public Module ModImpression
 
         Dim Rect As New SD.RectangleF(X, Y, Largeur, Hauteur)
 
-        e.Graphics.DrawString(Valeur, Police, New SD.SolidBrush(Couleur), Rect, Sf)
+        Texte_Mm(e.Graphics, Valeur, Police, Rect, Sf, New SD.SolidBrush(Couleur))
 
         Sf.Dispose()
         Sf = Nothing

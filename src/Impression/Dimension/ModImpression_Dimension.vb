@@ -15,7 +15,7 @@ Public Module ModImpression_Dimension
 
         Dim Size As New SD.SizeF
 
-        Size = Graphics.MeasureString(Texte, Police)
+        Size = ModImpression.Texte_Mm(Graphics, Texte, Police, SD.RectangleF.Empty, Nothing)
 
         Return Size.Width
 
@@ -42,7 +42,7 @@ Public Module ModImpression_Dimension
         Sf.Alignment = Align_X
         Sf.LineAlignment = SD.StringAlignment.Near
 
-        Graphics.MeasureString(Texte, Police, New SD.SizeF([Largeur], 32767), Sf, intChars, intLines)
+        ModImpression.Texte_Mm(Graphics, Texte, Police, New SD.RectangleF(0, 0, [Largeur], 32767), Sf, Nothing, intChars, intLines)
 
         Hauteur = (Police.GetHeight(Graphics)) * intLines
 

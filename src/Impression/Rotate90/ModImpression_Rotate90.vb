@@ -60,7 +60,7 @@ Public Module ModImpression_Rotate90
         Rect = New SD.RectangleF(Rect.X, (Container.Height - Rect.Y) * -1, Rect.Width, Rect.Height)
 
 
-        e.Graphics.DrawString(Valeur, Police, New SD.SolidBrush(Couleur), Rect, Sf)
+        ModImpression.Texte_Mm(e.Graphics, Valeur, Police, Rect, Sf, New SD.SolidBrush(Couleur))
 
         Sf.Dispose()
         Sf = Nothing

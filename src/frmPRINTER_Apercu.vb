@@ -30,6 +30,8 @@ Public Class frmPRINTER_Apercu
         PrintDialog.ShowDialog()
     End Sub
     Private Sub cmdImprimer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdImprimer.Click
+        ' Mono's preview leaves the document on its preview controller, which would print nothing.
+        Apercu.Document.PrintController = New PrintControllerWithStatusDialog(New Printing.StandardPrintController)
         Apercu.Document.Print()
         Me.Close()
     End Sub

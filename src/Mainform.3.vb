@@ -434,7 +434,10 @@ Partial Public Class Mainform
             ' The image is turned to transparent grayscale and saved as PNG, which keeps the alpha
             ' channel. Each new signature overwrites the file at SIGNATURE_Path.
             Img = Imagerie.ModImagerie.Transparence_GrayScale_Creer(Img, 80)
-            Img.Save(file, System.Drawing.Imaging.ImageFormat.Png)
+            ' Saved through a stream: under Mono the image library takes the path as given, '\' and all.
+            Using Flux As New System.IO.FileStream(file, System.IO.FileMode.Create)
+                Img.Save(Flux, System.Drawing.Imaging.ImageFormat.Png)
+            End Using
 
             ' Both previews get the same image object. They are set only after the save succeeds,
             ' so an error leaves them unchanged.

@@ -179,8 +179,11 @@ Public Module ModImpression
         Dim Mono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
         If Mono AndAlso Sf Is Nothing AndAlso Pinceau Is Nothing Then Sf = New SD.StringFormat(SD.StringFormatFlags.MeasureTrailingSpaces)
         Dim Px As Single = If(Mono AndAlso G.PageUnit = SD.GraphicsUnit.Millimeter, 96 / 25.4F, 1)
+        ' A width measured here comes back through millimetres a hair short (63 px as 62.99999) and
+        ' would wrap its own text: the layout width gets a tenth of a thousandth more.
+        Dim Lx As Single = Zone.Width * Px * 1.0001F
         If Pinceau Is Nothing Then
-            Dim Taille As SD.SizeF = G.MeasureString(Valeur, Police, New SD.SizeF(Zone.Width * Px, Zone.Height * Px), Sf, Caracteres, Lignes)
+            Dim Taille As SD.SizeF = G.MeasureString(Valeur, Police, New SD.SizeF(Lx, Zone.Height * Px), Sf, Caracteres, Lignes)
             Return New SD.SizeF(Taille.Width / Px, Taille.Height / Px)
         End If
         If Px = 1 Then
@@ -198,7 +201,7 @@ Public Module ModImpression
         ' Pixels to millimetres, the caller's transform, then millimetres to the surface's unit.
         G.ScaleTransform(1 / Px, 1 / Px, SDD.MatrixOrder.Prepend)
         G.ScaleTransform(K, K, SDD.MatrixOrder.Append)
-        G.DrawString(Valeur, Police, Pinceau, New SD.RectangleF(Zone.X * Px, Zone.Y * Px, Zone.Width * Px, Zone.Height * Px), Sf)
+        G.DrawString(Valeur, Police, Pinceau, New SD.RectangleF(Zone.X * Px, Zone.Y * Px, Lx, Zone.Height * Px), Sf)
         G.Restore(Etat)
         Return Zone.Size
     End Function

@@ -306,6 +306,8 @@ Namespace C1.Win.C1FlexGrid
                     Grille.LignesOtees(n)
                 Else
                     Grille.Reafficher()
+                    ' As the grid does, the cursor goes to the first data row once there is one.
+                    If Grille.Row < _Fixed AndAlso Liste.Count > _Fixed Then Grille.Row = _Fixed
                 End If
             End Set
         End Property

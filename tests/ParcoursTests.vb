@@ -122,6 +122,7 @@ Public Class ParcoursTests
             Assert.Equal(New Object() {Ligne, Cellules(Ligne, 0), CDec(Cellules(Ligne, 2)), Cellules(Ligne, 1)},
                          {Grille(Ligne, "LIGNE"), Grille(Ligne, "CHEQUE_Ordre"), Grille(Ligne, "CHEQUE_Montant"), Grille(Ligne, "CHEQUE_Verso")})
         Next
+        Assert.Equal("Durand", Main.usrCHEQUE_Recto_Apercu.CHEQUE_Ordre)
         Grille.Row = 2
         Assert.Equal("Martin", Main.usrCHEQUE_Recto_Apercu.CHEQUE_Ordre)
         Assert.Equal(40D, Main.usrCHEQUE_Recto_Apercu.CHEQUE_Montant)
@@ -168,9 +169,12 @@ Public Class ParcoursTests
         Dim Signature As Bitmap = CType(Imagerie.ModImagerie.Transparence_GrayScale_Creer(Image, Tolerance), Bitmap)
         Assert.Equal(0, Signature.GetPixel(0, 0).A)
         Assert.Equal(Color.FromArgb(80, 80, 80).ToArgb, Signature.GetPixel(1, 0).ToArgb)
-        Assert.Equal(If(Clair_Transparent, 0, Color.FromArgb(180, 180, 180).ToArgb), If(Clair_Transparent, CInt(Signature.GetPixel(2, 0).A), Signature.GetPixel(2, 0).ToArgb))
+        Dim Clair As Color = Signature.GetPixel(2, 0)
+        If Clair_Transparent Then Assert.Equal(0, Clair.A) Else Assert.Equal(Color.FromArgb(180, 180, 180).ToArgb, Clair.ToArgb)
         Assert.Equal(Color.White.ToArgb, Image.GetPixel(0, 0).ToArgb)
     End Sub
+
+    Private Shared ReadOnly Hasard As New Random
 
     Private Shared Function Banque_Creer(ByVal Num_Last As Integer) As Long
         Dim B As BANQUE.sData = BANQUE.ModBANQUE.Init()
@@ -179,6 +183,11 @@ Public Class ParcoursTests
         B.BANQUE_CHEQUE_Largeur = 17.5D : B.BANQUE_CHEQUE_Hauteur = 8D
         B.BANQUE_ORDRE_X = 1D : B.BANQUE_ORDRE_Y = 3.2D : B.BANQUE_ORDRE_Largeur = 11D : B.BANQUE_ORDRE_Hauteur = 0.7D
         Return BANQUE.ModBANQUE.Memoriser(B).BANQUE_ID
+    End Function
+
+    ''' <summary>Des chiffres seuls : "ff" ou "fi" sortiraient du PDF en ligature.</summary>
+    Private Shared Function Jeton() As String
+        Return Hasard.Next(10000000, 100000000).ToString
     End Function
 
     Private Shared Function Pdfs() As String()
@@ -223,7 +232,7 @@ Public Class ParcoursTests
         Dim Main As Mainform = Charger()
         Combo.ModCombo.Selectionner(Main.cmbBANQUE_ID, ID)
         Main.optACTION_Plusieurs_Cheque.Checked = True
-        Dim Ordres() As String = {"Dupont " & Guid.NewGuid.ToString("N").Substring(0, 8), "Durand " & Guid.NewGuid.ToString("N").Substring(0, 8)}
+        Dim Ordres() As String = {"Dupont " & Jeton(), "Durand " & Jeton()}
         Ligne_Ajouter(Main, Ordres(0), 10D, "")
         Ligne_Ajouter(Main, Ordres(1), 20D, "")
         ' Quitter la cellule ouverte y écrit l'ordre tapé.
@@ -257,7 +266,7 @@ Public Class ParcoursTests
         Main.chkVERSO_SIGNATURE_Is.Checked = False
         Main.cmdVERSO_ALIGN_X_Click(Main.cmdVERSO_ALIGN_X_Gauche, Nothing)
         Main.cmdVERSO_ALIGN_Y_Click(Main.cmdVERSO_ALIGN_Y_Haut, Nothing)
-        Dim Mots() As String = {"Verso0", "Verso1", "Verso2"}.Select(Function(M) M & Guid.NewGuid.ToString("N").Substring(0, 8)).ToArray
+        Dim Mots() As String = {"Verso0", "Verso1", "Verso2"}.Select(Function(M) M & Jeton()).ToArray
         Dim Sens() As C1.Win.C1Command.C1Command = {Main.cmdIMPRIMANTE_Sens_0, Main.cmdIMPRIMANTE_Sens_1, Main.cmdIMPRIMANTE_Sens_2}
         Dim Avant As String() = Pdfs()
         For Choix As Integer = 0 To 2

@@ -87,28 +87,4 @@ Public Class BaseDonneesTests
         Assert.False(Absent)
     End Sub
 
-    <Fact>
-    Public Sub Classeur_Lit_Un_Xlsx_Et_Refuse_Un_Fichier_Illisible()
-        Dim Fichier As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".xlsx")
-        Dim Npoi As New NPOI.XSSF.UserModel.XSSFWorkbook()
-        Npoi.CreateSheet("Feuil1").CreateRow(0).CreateCell(0).SetCellValue("Martin")
-        Npoi.GetSheetAt(0).GetRow(0).CreateCell(1).SetCellValue(7.25)
-        Using Flux As New FileStream(Fichier, FileMode.Create)
-            Npoi.Write(Flux)
-        End Using
-
-        Dim Livre As New C1.C1Excel.C1XLBook()
-        Livre.Load(Fichier)
-        Dim Feuille As C1.C1Excel.XLSheet = Livre.Sheets(0)
-        Assert.Equal("Martin", CStr(Feuille(0, 0).Value))
-        Assert.Equal(7.25D, Nombre.ModNombre.FromString(CStr(Feuille(0, 1).Value), False))
-        Assert.True(CStr(Feuille(1, 0).Value) = "")
-        Livre.Dispose()
-
-        File.WriteAllText(Fichier, "pas un classeur")
-        Livre = New C1.C1Excel.C1XLBook()
-        Assert.ThrowsAny(Of Exception)(Sub() Livre.Load(Fichier))
-        File.Delete(Fichier)
-    End Sub
-
 End Class

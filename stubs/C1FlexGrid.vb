@@ -642,7 +642,7 @@ Namespace C1.Win.C1FlexGrid
             b.Bounds = place
             b.Visible = visible
             If Not visible Then b.Value = 0 : Return
-            b.Maximum = total - 1
+            b.Maximum = Math.Max(0, total - 1)
             b.LargeChange = Math.Max(1, vue)
             b.SmallChange = 17
             Positionner(b, b.Value)

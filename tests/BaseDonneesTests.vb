@@ -3,6 +3,9 @@ Imports MimeNex
 Imports Xunit.Abstractions
 
 <Assembly: TestFramework("MimeNex.Tests.BaseDonneesCadre", "MimeNex.Tests")>
+' Les tests passent l'un après l'autre : sous Mono, deux fils qui lisent la liste des imprimantes
+' (PrintingServicesUnix) en même temps peuvent la corrompre et boucler sans fin.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Runs before any test. Under dotnet test, DataFolderGet falls back to LocalApplicationData, which

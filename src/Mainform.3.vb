@@ -270,7 +270,7 @@ Partial Public Class Mainform
         Internet.ModInternet.Naviguer(General.ModGeneral.Site_URL)
     End Sub
     Private Sub cmdQuitter_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles cmdQuitter.Click
-        Application.ExitThread()
+        Me.Close()
     End Sub
     Private Sub cmdAide_Click(ByVal sender As System.Object, ByVal e As C1.Win.C1Command.ClickEventArgs) Handles cmdAide.Click
         Internet.ModInternet.Naviguer(General.ModGeneral.Site_URL & Variables.ModVariables.LIEN_Aide)

@@ -267,7 +267,7 @@ Partial Public Class Mainform
         If ColName = "CHEQUE_ORDRE" Then
             usrCHEQUE_Recto_Apercu.CHEQUE_Ordre = TabPLUSIEURS_CHEQUE_Listing.Editor.Text
         ElseIf ColName = "CHEQUE_MONTANT" Then
-            usrCHEQUE_Recto_Apercu.CHEQUE_Montant = CDec(TabPLUSIEURS_CHEQUE_Listing.Editor.Text)
+            usrCHEQUE_Recto_Apercu.CHEQUE_Montant = Nombre.ModNombre.FromString(TabPLUSIEURS_CHEQUE_Listing.Editor.Text, True)
         ElseIf ColName = "CHEQUE_VERSO" Then
             UsrCHEQUE_Verso_Apercu.Verso_Content = TabPLUSIEURS_CHEQUE_Listing.Editor.Text
         End If
@@ -420,8 +420,8 @@ Partial Public Class Mainform
 
             Imprimer = New clsCheque_Recto_Imprimer
             ' The cheque number printed is the last number stored for the selected bank plus one.
-            ' A stored 1234 prints as 1235. A bank must be selected.
-            Imprimer.Imprimer(cmbUN_CHEQUE_Ordre.Text, Nombre.ModNombre.FromString(txtUN_CHEQUE_Montant.Text, True), Me, BANQUE.ModBANQUE.Init(CType(cmbBANQUE_ID.SelectedItem, ClsItem).ID).BANQUE_CHEQUE_Num_Last + 1)
+            ' A stored 1234 prints as 1235. With no bank selected, Imprimer shows its own message.
+            Imprimer.Imprimer(cmbUN_CHEQUE_Ordre.Text, Nombre.ModNombre.FromString(txtUN_CHEQUE_Montant.Text, True), Me, If(IsNothing(cmbBANQUE_ID.SelectedItem), 0, BANQUE.ModBANQUE.Init(CType(cmbBANQUE_ID.SelectedItem, ClsItem).ID).BANQUE_CHEQUE_Num_Last + 1))
             Imprimer = Nothing
 
         End If

@@ -93,4 +93,14 @@ Public Class DemarrageTests
         Depart.Close()
     End Sub
 
+    ''' <summary>Fichier > Quitter ferme le Mainform, qui enregistre la configuration comme à la fermeture.</summary>
+    <Fact>
+    Public Sub Quitter_Enregistre_La_Configuration()
+        Dim Main As Mainform = Charger()
+        Dim Ville As String = "Ville " & Now.Ticks
+        Main.txtCHEQUE_Ville.Text = Ville
+        GetType(Mainform).GetMethod("cmdQuitter_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Main.cmdQuitter, Nothing})
+        Assert.Equal(Ville, Config.Str.ModConfig_Str.Get_Valeur(Config.Str.eID.CHEQUE_Ville))
+    End Sub
+
 End Class

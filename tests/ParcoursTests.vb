@@ -36,6 +36,24 @@ Public Class ParcoursTests
         Grille(Grille.Row, "CHEQUE_Verso") = Verso
     End Sub
 
+    ''' <summary>Répond OK à chaque MsgBox ouverte pendant Action ; rend leurs textes.</summary>
+    Private Shared Function Messages_Repondre(ByVal Action As Action) As List(Of String)
+        Dim Textes As New List(Of String)
+        Dim Minuterie As New Timer With {.Interval = 200}
+        AddHandler Minuterie.Tick, Sub()
+                                       For Each F As Form In Application.OpenForms.Cast(Of Form).ToList
+                                           If F.GetType.Name = "MessageBoxForm" AndAlso F.DialogResult = DialogResult.None Then
+                                               Textes.Add(CStr(F.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
+                                               F.DialogResult = DialogResult.OK
+                                           End If
+                                       Next
+                                   End Sub
+        Minuterie.Start()
+        Action()
+        Minuterie.Dispose()
+        Return Textes
+    End Function
+
     Private Shared Function Teinte(ByVal Img As Image) As Integer
         Return CType(Img, Bitmap).GetPixel(18, 18).ToArgb
     End Function
@@ -288,6 +306,44 @@ Public Class ParcoursTests
         Dim Ecart As Double = 827 * 0.72 - 80 / 25.4 * 72
         Assert.InRange(Distance(Coin(1), Coin(2)), Ecart - 1, Ecart + 1)
         Assert.InRange(Distance(Coin(0), New PointF((Coin(1).X + Coin(2).X) / 2, (Coin(1).Y + Coin(2).Y) / 2)), 0, 1)
+        Main.Dispose()
+    End Sub
+
+    ''' <summary>Sans banque, le recto s'arrête au message de l'étape 2 : ni erreur, ni ligne d'historique.</summary>
+    <Fact>
+    Public Sub Recto_Sans_Banque_Affiche_Le_Message_Sans_Rien_Ecrire()
+        Dim Main As Mainform = Charger()
+        Main.cmbBANQUE_ID.Items.Clear()
+        Main.txtUN_CHEQUE_Montant.Text = "10"
+        Dim Compter As Func(Of Object) = Function()
+                                             Dim DB As New ClsDatabase_Access_2003 With {.SQL = "SELECT COUNT(*) FROM HISTORIQUE"}
+                                             DB.Reader() : DB.Reader_Next()
+                                             Dim Nombre As Object = DB.Read(0)
+                                             DB.Dispose()
+                                             Return Nombre
+                                         End Function
+        Dim Lignes As Object = Compter()
+
+        Dim Messages As List(Of String) = Messages_Repondre(Sub() Cliquer(Main.cmdUN_CHEQUE_RECTO_Imprimer))
+
+        Assert.Equal("Veuillez créer une banque à l'étape 2.", Messages.Last)
+        Assert.Equal(Lignes, Compter())
+        Main.Dispose()
+    End Sub
+
+    ''' <summary>Le montant tapé dans la liste passe à l'aperçu comme il se lit : 0 pour un texte qui n'est pas un nombre.</summary>
+    <Fact>
+    Public Sub Montant_Tape_Dans_La_Liste_Suit_L_Apercu()
+        Dim Main As Mainform = Charger()
+        Dim Grille As C1.Win.C1FlexGrid.C1FlexGrid = Main.TabPLUSIEURS_CHEQUE_Listing
+        Main.optACTION_Plusieurs_Cheque.Checked = True
+        Ligne_Ajouter(Main, "Durand", 12.5D, "")
+        Grille.StartEditing(1, Grille.Cols("CHEQUE_Montant").Index)
+        For Each Saisie As KeyValuePair(Of String, Decimal) In {New KeyValuePair(Of String, Decimal)("12x", 0D), New KeyValuePair(Of String, Decimal)("250,75", 250.75D)}
+            Grille.Editor.Text = Saisie.Key
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Grille.Editor, {New KeyEventArgs(Keys.X)})
+            Assert.Equal(Saisie.Value, Main.usrCHEQUE_Recto_Apercu.CHEQUE_Montant)
+        Next
         Main.Dispose()
     End Sub
 

@@ -429,6 +429,10 @@ Next_Row:
 
     Private Sub picAgrandir_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles picAgrandir.MouseDown
         Mouse_Position = System.Windows.Forms.Cursor.Position
+        ' Mono lays an AutoSize form out again to its contents on every resize: the grip takes the
+        ' size over from here, starting from the one the form has now.
+        Me.Size = Me.Size
+        Me.AutoSize = False
     End Sub
 
     Private Sub picAgrandir_MouseMove(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles picAgrandir.MouseMove

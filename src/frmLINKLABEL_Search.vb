@@ -312,7 +312,7 @@ Public Class frmLINKLABEL_Search
             For Col_i = Col_i To TabData.Cols.Count - 1
                 If TabData.Cols(Col_i).Visible Then
 
-                    If CStr(TabData.Item(Row_i, Col_i)).IndexOf(txtRechercher.Text, 0, StringComparison.CurrentCultureIgnoreCase) > -1 Then
+                    If Convert.ToString(TabData.Item(Row_i, Col_i)).IndexOf(txtRechercher.Text, 0, StringComparison.CurrentCultureIgnoreCase) > -1 Then
                         TabData.Rows(Row_i).Visible = True
                         ' Only the first matching row becomes current.
                         If Idx <> -1 Then

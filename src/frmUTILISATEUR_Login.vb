@@ -9,11 +9,12 @@ Public Class frmUTILISATEUR_Login
     ''' </summary>
     Public Shared Function Verifier(ByVal Login As String, ByVal Password As String, ByVal DB As ClsDatabase_Access_2003) As Int64
         Dim ID As Int64 = 0
-        DB.SQL = "SELECT UTILISATEUR_ID FROM UTILISATEUR WHERE UTILISATEUR_Login=? AND UTILISATEUR_Password=? AND UTILISATEUR_Inactif=0"
+        DB.SQL = "SELECT UTILISATEUR_ID, UTILISATEUR_Password FROM UTILISATEUR WHERE UTILISATEUR_Login=? AND UTILISATEUR_Inactif=0"
         DB.Parametres.Add(Login)
-        DB.Parametres.Add(Password)
         DB.Reader()
-        If DB.Reader_Next Then ID = CType(DB.Read("UTILISATEUR_ID"), Int64)
+        Do While ID = 0 AndAlso DB.Reader_Next
+            If UTILISATEUR.ModUtilisateur.Password_Verifier(Password, DB.Read("UTILISATEUR_Password")) Then ID = CType(DB.Read("UTILISATEUR_ID"), Int64)
+        Loop
         DB.Reader_Close()
         Return ID
     End Function

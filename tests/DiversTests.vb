@@ -53,6 +53,16 @@ Public Class DiversTests
         Assert.Equal(CStr(Ids(0)), Lien.Tag)
         Assert.Equal(LinkSearch.eResult.Selection, F.Result)
         F.Dispose()
+
+        ' Une colonne vide dans la requête : le filtre passe la cellule sans tomber.
+        F = New frmLINKLABEL_Search
+        F.Init(Lien, "SELECT BANQUE_ID, BANQUE_Nom, NULL AS Note FROM BANQUE")
+        Saisie = F.Controls.Find("txtRechercher", True)(0)
+        Saisie.Text = "yack " & Jeton
+        Taper(Saisie, Keys.K)
+        Taper(Saisie, Keys.Enter)
+        Assert.Equal(CStr(Ids(1)), Lien.Tag)
+        F.Dispose()
     End Sub
 
     ''' <summary>Lève KeyUp sur la zone de saisie, comme une touche relâchée.</summary>

@@ -32,7 +32,7 @@ Public Class RecordsTests
 
     <Fact>
     Public Sub UTILISATEUR_Memoriser_Insere_Avec_ID_0_Puis_Met_A_Jour_Par_ID()
-        Dim ID As Long = NouvelUtilisateur("login", "secret")
+        Dim ID As Long = NouvelUtilisateur(Nom, "secret")
         Assert.NotEqual(0L, ID)
         Dim Data As UTILISATEUR.sData = UTILISATEUR.ModUtilisateur.Init(ID, DB)
         Data.UTILISATEUR_Password = "autre"
@@ -40,8 +40,11 @@ Public Class RecordsTests
 
         Dim Lu As UTILISATEUR.sData = UTILISATEUR.ModUtilisateur.Init(ID, DB)
         Assert.Equal(ID, Data.UTILISATEUR_ID)
-        Assert.Equal("autre", Lu.UTILISATEUR_Password)
         Assert.Equal(Nom, Lu.UTILISATEUR_Nom)
+        ' Le mot de passe n'est pas stocké en clair ; la fiche relue et réenregistrée le garde.
+        Assert.DoesNotContain("autre", Lu.UTILISATEUR_Password)
+        UTILISATEUR.ModUtilisateur.Memoriser(Lu, DB)
+        Assert.Equal(ID, frmUTILISATEUR_Login.Verifier(Nom, "autre", DB))
     End Sub
 
     ''' <summary>La ligne supprimée reste lisible par son ID mais sort de la liste des actifs.</summary>

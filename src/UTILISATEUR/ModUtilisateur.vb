@@ -92,7 +92,7 @@ Public Module ModUtilisateur
                          ") VALUES ("
             DB.SQL &= "'" & SQL(Data.UTILISATEUR_Nom) & "', "
             DB.SQL &= "'" & SQL(Data.UTILISATEUR_Login) & "', "
-            DB.SQL &= "'" & SQL(Data.UTILISATEUR_Password) & "', "
+            DB.SQL &= "'" & SQL(Password_Hash(Data.UTILISATEUR_Password)) & "', "
             DB.SQL &= "" & ToInt(Data.UTILISATEUR_Inactif) & ");"
             ' The returned ID replaces 0, so saving the same structure again updates instead of
             ' adding a second row.
@@ -103,7 +103,7 @@ Public Module ModUtilisateur
             DB.SQL = "UPDATE UTILISATEUR SET "
             DB.SQL &= "UTILISATEUR_Nom='" & SQL(Data.UTILISATEUR_Nom) & "', "
             DB.SQL &= "UTILISATEUR_Login='" & SQL(Data.UTILISATEUR_Login) & "', "
-            DB.SQL &= "UTILISATEUR_Password='" & SQL(Data.UTILISATEUR_Password) & "' "
+            DB.SQL &= "UTILISATEUR_Password='" & SQL(Password_Hash(Data.UTILISATEUR_Password)) & "' "
             DB.SQL &= "WHERE UTILISATEUR_ID=" & Data.UTILISATEUR_ID
             DB.Execute()
         End If
@@ -184,6 +184,32 @@ Public Module ModUtilisateur
         End If
         DB.Reader_Close()
         Return Data
+    End Function
+
+    ''' <summary>
+    ''' Forme stockée d'un mot de passe : sel et empreinte PBKDF2. Une valeur déjà sous cette forme,
+    ''' relue et renvoyée telle quelle par la feuille de modification, est gardée.
+    ''' </summary>
+    Public Function Password_Hash(ByVal Password As String) As String
+        If Password.StartsWith("PBKDF2$") Then Return Password
+        Dim Sel(15) As Byte
+        Using Generateur As New Security.Cryptography.RNGCryptoServiceProvider
+            Generateur.GetBytes(Sel)
+        End Using
+        Return "PBKDF2$" & Convert.ToBase64String(Sel) & "$" & Password_Empreinte(Password, Sel)
+    End Function
+
+    ''' <summary>Vrai si le mot de passe saisi répond à la valeur stockée, empreinte ou texte d'une base antérieure.</summary>
+    Public Function Password_Verifier(ByVal Password As String, ByVal Stocke As String) As Boolean
+        If Stocke.StartsWith("PBKDF2$") = False Then Return Password = Stocke
+        Dim Parties() As String = Stocke.Split("$"c)
+        Return Password_Empreinte(Password, Convert.FromBase64String(Parties(1))) = Parties(2)
+    End Function
+
+    Private Function Password_Empreinte(ByVal Password As String, ByVal Sel() As Byte) As String
+        Using Derivation As New Security.Cryptography.Rfc2898DeriveBytes(Password, Sel, 10000, Security.Cryptography.HashAlgorithmName.SHA256)
+            Return Convert.ToBase64String(Derivation.GetBytes(32))
+        End Using
     End Function
 
 #End Region

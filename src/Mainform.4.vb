@@ -505,6 +505,7 @@ Public Class ClsDatabase_Access_2003
 
         dbComm = Commande(SQL)
         dbComm.ExecuteNonQuery()
+        dbComm.Dispose()
 
         ' @@identity is read on the same connection straight after the insert, because Jet returns
         ' the last identity for that connection.

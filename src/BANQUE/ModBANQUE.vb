@@ -135,6 +135,7 @@ Public Module ModBANQUE
         Dim Data As ModBANQUE.sData
 
         Data = Init(BANQUE_ID, DB)
+        DB.Dispose() : DB = Nothing
         ' A zero key makes Memoriser insert a new row instead of overwriting the source template.
         ' The web code and date are reset, while everything else is copied as loaded, including
         ' the last cheque number and the inactive flag.
@@ -364,6 +365,7 @@ Public Module ModBANQUE
 
             MsgBox("Une erreur est survenue lors de l'export : " & Ex.Message, MsgBoxStyle.Exclamation, "Allarex-Chèque")
         End Try
+        DB.Dispose() : DB = Nothing
     End Sub
 #End Region
 

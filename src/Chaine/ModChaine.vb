@@ -149,7 +149,7 @@ Public Module ModChaine
     For i = 0 To Chaines.Length - 1
       If (Chaines(i) <> "") Then
         ReDim Preserve Chaines_Valeurs(Chaines_Valeurs.Length)
-        Chaines_Valeurs(Chaines_Valeurs.Length - 1) = CInt(Val(Chaines(i)))
+        Chaines_Valeurs(Chaines_Valeurs.Length - 1) = CLng(Val(Chaines(i)))
       End If
     Next
 

@@ -103,7 +103,7 @@ Public Module ModCouleur
         ' Channel order depends on lngLen Mod 3. Color.FromArgb throws ArgumentException if any
         ' channel is outside 0–255.
         If lngLen Mod 3 = 0 Then
-            tmpColor = Color.FromArgb(rouge, bleu, bleu)
+            tmpColor = Color.FromArgb(bleu, rouge, lngYeah)
         ElseIf lngLen Mod 3 = 1 Then
             tmpColor = Color.FromArgb(rouge, lngYeah, bleu)
         Else

@@ -25,21 +25,24 @@ Public Module ModGeneral
         ' The steps run in order, so a stored 0 climbs to 3 in one call, and each version is saved
         ' before the next step. A stored value above 2 is left unchanged. A new step goes after
         ' the last one and should end at Version_Num.
-        Version = 0
-        Version = ModConfig_Int.Get_Valeur(eID.VERSION_Num, DB)
-        If Version = 0 Then
-            Version += 1
-            ModConfig_Int.Set_Valeur(eID.VERSION_Num, Version, DB)
-        End If
-        If Version = 1 Then
-            Version += 1
-            ModConfig_Int.Set_Valeur(eID.VERSION_Num, Version, DB)
-        End If
-        If Version = 2 Then
-            Version += 1
-            ModConfig_Int.Set_Valeur(eID.VERSION_Num, Version, DB)
-        End If
-        DB.Dispose()
+        Try
+            Version = 0
+            Version = ModConfig_Int.Get_Valeur(eID.VERSION_Num, DB)
+            If Version = 0 Then
+                Version += 1
+                ModConfig_Int.Set_Valeur(eID.VERSION_Num, Version, DB)
+            End If
+            If Version = 1 Then
+                Version += 1
+                ModConfig_Int.Set_Valeur(eID.VERSION_Num, Version, DB)
+            End If
+            If Version = 2 Then
+                Version += 1
+                ModConfig_Int.Set_Valeur(eID.VERSION_Num, Version, DB)
+            End If
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
     End Sub
 

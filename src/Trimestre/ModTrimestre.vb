@@ -14,7 +14,7 @@ Namespace Trimestre
                 Case Is < 7
                     Return "2nd Trimestre"
                 Case Is < 10
-                    Return "3ème Trimstre"
+                    Return "3ème Trimestre"
                 Case Else
                     Return "4ème Trimestre"
             End Select

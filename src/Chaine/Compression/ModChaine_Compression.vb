@@ -62,11 +62,11 @@ Public Module ModChaine_Compression
 
     If (Valeur = "") Then Return ""
 
-    If (Prefixe <> "") Then
+    If (Prefixe <> "") AndAlso Valeur.StartsWith(Prefixe) Then
       Valeur = Valeur.Substring(Prefixe.Length, Valeur.Length - Prefixe.Length)
     End If
 
-    If (Suffixe <> "") Then
+    If (Suffixe <> "") AndAlso Valeur.EndsWith(Suffixe) Then
       Valeur = Valeur.Substring(0, Valeur.Length - Suffixe.Length)
     End If
 
@@ -198,7 +198,7 @@ Public Module ModChaine_Compression
       TransformationEncryption.Dispose()
       FluxEncryption.Dispose()
 
-      Dim DecryptByte(BytesCount) As Byte
+      Dim DecryptByte(BytesCount - 1) As Byte
       Array.Copy(Bytes, DecryptByte, BytesCount)
       Return DecryptByte
 

@@ -8,8 +8,11 @@ Public Module ModConfig_Bool
     Public Function Get_Valeur(CONFIG_BOOL_ID As eID) As Boolean
         Dim Valeur As Boolean = False
         Dim DB As New ClsDatabase_Access_2003
-        Valeur = Get_Valeur(CONFIG_BOOL_ID, DB)
-        DB.Dispose()
+        Try
+            Valeur = Get_Valeur(CONFIG_BOOL_ID, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
         Return Valeur
     End Function
@@ -39,8 +42,11 @@ Public Module ModConfig_Bool
     ''' </summary>
     Public Sub Set_Valeur(CONFIG_BOOL_ID As eID, CONFIG_BOOL_Valeur As Boolean)
         Dim DB As New ClsDatabase_Access_2003
-        Set_Valeur(CONFIG_BOOL_ID, CONFIG_BOOL_Valeur, DB)
-        DB.Dispose()
+        Try
+            Set_Valeur(CONFIG_BOOL_ID, CONFIG_BOOL_Valeur, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
     End Sub
 

@@ -8,8 +8,11 @@ Public Module ModConfig_Dec
     Public Function Get_Valeur(CONFIG_DEC_ID As eID) As Decimal
         Dim Valeur As Decimal = 0
         Dim DB As New ClsDatabase_Access_2003
-        Valeur = Get_Valeur(CONFIG_DEC_ID, DB)
-        DB.Dispose()
+        Try
+            Valeur = Get_Valeur(CONFIG_DEC_ID, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
         Return Valeur
     End Function
@@ -38,8 +41,11 @@ Public Module ModConfig_Dec
     ''' </summary>
     Public Sub Set_Valeur(CONFIG_DEC_ID As eID, CONFIG_DEC_Valeur As Decimal)
         Dim DB As New ClsDatabase_Access_2003
-        Set_Valeur(CONFIG_DEC_ID, CONFIG_DEC_Valeur, DB)
-        DB.Dispose()
+        Try
+            Set_Valeur(CONFIG_DEC_ID, CONFIG_DEC_Valeur, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
     End Sub
 

@@ -8,8 +8,11 @@ Public Module ModConfig_Int
     Public Function Get_Valeur(CONFIG_INT_ID As eID) As Integer
         Dim Valeur As Integer = 0
         Dim DB As New ClsDatabase_Access_2003
-        Valeur = Get_Valeur(CONFIG_INT_ID, DB)
-        DB.Dispose()
+        Try
+            Valeur = Get_Valeur(CONFIG_INT_ID, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
         Return Valeur
     End Function
@@ -38,8 +41,11 @@ Public Module ModConfig_Int
     ''' </summary>
     Public Sub Set_Valeur(CONFIG_INT_ID As eID, CONFIG_INT_Valeur As Integer)
         Dim DB As New ClsDatabase_Access_2003
-        Set_Valeur(CONFIG_INT_ID, CONFIG_INT_Valeur, DB)
-        DB.Dispose()
+        Try
+            Set_Valeur(CONFIG_INT_ID, CONFIG_INT_Valeur, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
     End Sub
 

@@ -9,8 +9,11 @@ Public Module ModConfig_Str
         Dim Valeur As String = ""
 
         Dim DB As New ClsDatabase_Access_2003
-        Valeur = Get_Valeur(CONFIG_STR_ID, DB)
-        DB.Dispose()
+        Try
+            Valeur = Get_Valeur(CONFIG_STR_ID, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
 
         Return Valeur
@@ -40,8 +43,11 @@ Public Module ModConfig_Str
     ''' </summary>
     Public Sub Set_Valeur(CONFIG_STR_ID As eID, CONFIG_STR_Valeur As String)
         Dim DB As New ClsDatabase_Access_2003
-        Set_Valeur(CONFIG_STR_ID, CONFIG_STR_Valeur, DB)
-        DB.Dispose()
+        Try
+            Set_Valeur(CONFIG_STR_ID, CONFIG_STR_Valeur, DB)
+        Finally
+            DB.Dispose()
+        End Try
         DB = Nothing
     End Sub
 

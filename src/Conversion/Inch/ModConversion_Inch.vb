@@ -8,8 +8,8 @@ Public Module ModConversion_Inch
     End Function
 
     Public Function FromMm([Value] As Single) As Integer
-        ' 10 gives 39.369…, which is truncated to 39.
-        Return System.Math.Truncate([Value] * 3.9369091)
+        ' 10 gives 39.370…, which is truncated to 39.
+        Return System.Math.Truncate([Value] / 0.254)
     End Function
 End Module
 End Namespace

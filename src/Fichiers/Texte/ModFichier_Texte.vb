@@ -21,11 +21,14 @@ Namespace Fichiers.Texte
             FS = New FileStream(Fichier, FileMode.Open, FileAccess.Read)
             ' This StreamReader constructor still honours a byte order mark found in the file.
             Flux = New StreamReader(FS, Encodage)
-            Contenu = Flux.ReadToEnd
-            Flux.Close()
-            FS.Close()
-            Flux.Dispose()
-            FS.Dispose()
+            Try
+                Contenu = Flux.ReadToEnd
+                Flux.Close()
+                FS.Close()
+            Finally
+                Flux.Dispose()
+                FS.Dispose()
+            End Try
 
             Return Contenu
         End Function
@@ -40,13 +43,16 @@ Namespace Fichiers.Texte
             ' FileMode.Create truncates an existing file.
             FS = New FileStream(Fichier, FileMode.Create, FileAccess.Write)
             Flux = New StreamWriter(FS, Encodage)
-            Flux.Write(Contenu)
-            ' The writer must be closed first so its buffer is flushed into the stream before the
-            ' stream closes.
-            Flux.Close()
-            FS.Close()
-            Flux.Dispose()
-            FS.Dispose()
+            Try
+                Flux.Write(Contenu)
+                ' The writer must be closed first so its buffer is flushed into the stream before the
+                ' stream closes.
+                Flux.Close()
+                FS.Close()
+            Finally
+                Flux.Dispose()
+                FS.Dispose()
+            End Try
         End Sub
 
     End Module

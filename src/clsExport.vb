@@ -110,7 +110,7 @@ Public Class clsExport
                         If Tab.MergedRanges(Merged_Range).r2 = Tab.Rows.Fixed - 1 Then
                             If Tab.MergedRanges(Merged_Range).c1 = Col Then
                                 Entete_Found = True
-                                While Tab.MergedRanges(Merged_Range).c2 > Col
+                                While Tab.MergedRanges(Merged_Range).c2 >= Col
                                     If Tab.Cols(Col).Visible = True Then
                                         Merged_Cols += 1
                                         Largeur += Tab.Cols(Col).WidthDisplay * Page_Largeur / Tab_Width
@@ -118,10 +118,11 @@ Public Class clsExport
                                     End If
                                     ' This moves the outer For counter itself, so columns inside
                                     ' the merge are not handled again as single headers. The While
-                                    ' stops when Col reaches c2, and the outer Next then steps
-                                    ' past it.
+                                    ' stops when Col passes c2, Col is set back to c2, and the
+                                    ' outer Next then steps past it.
                                     Col += 1
                                 End While
+                                Col -= 1
                                 ' The header width is the sum of the visible member column widths,
                                 ' so the header spans exactly its columns.
                                 Entete_Ajouter(Txt, Largeur, Merged_Cols)
@@ -303,7 +304,9 @@ Public Class clsExport
                     For Col = 0 To Colonnes.Length - 1
                         ' White backgrounds are not filled and are left as blank paper.
                         If Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).BackColor <> Color.White Then
-                            e.Graphics.FillRectangle(New SolidBrush(Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).BackColor), Colonnes(Col).X, Y, Colonnes(Col).Largeur, Hauteur + 1)
+                            Using Fond As New SolidBrush(Tab.GetCellStyleDisplay(Print_Row, Colonnes(Col).Col).BackColor)
+                                e.Graphics.FillRectangle(Fond, Colonnes(Col).X, Y, Colonnes(Col).Largeur, Hauteur + 1)
+                            End Using
                         End If
                         e.Graphics.DrawRectangle(Ligne_Fine, Colonnes(Col).X, Y, Colonnes(Col).Largeur, Hauteur + 1)
 
@@ -484,14 +487,14 @@ Page_Suivante:
             ' width times 1.35, so 100 px becomes 135 px in twips. The header row height is the
             ' fixed row count times the first row height times 1.35, so 2 rows of 20 px give 54
             ' px.
-            Sheet.Columns(Entete_Col_Cpt).Width = C1.C1Excel.C1XLBook.PixelsToTwips(Tab.Cols(Colonnes(Entete_Col_Cpt).Col).Width * 1.35)
-            Sheet.Rows(Excel_Row).Height = C1.C1Excel.C1XLBook.PixelsToTwips((Tab.Rows.Fixed * (CInt(Tab.Rows(0).Height)) * 1.35))
+            Sheet.Columns(Entete_Col_Cpt).Width = C1.C1Excel.C1XLBook.PixelsToTwips(Tab.Cols(Colonnes(Entete_Col_Cpt).Col).WidthDisplay * 1.35)
+            Sheet.Rows(Excel_Row).Height = C1.C1Excel.C1XLBook.PixelsToTwips((Tab.Rows.Fixed * (CInt(Tab.Rows(0).HeightDisplay)) * 1.35))
         Next
 
         ' Ajoute les entêtes Col
         Entete_Col = 0
         For Entete_Col_Cpt = 0 To Entetes.Length - 1
-            CellRange = New C1.C1Excel.XLCellRange(Excel_Row, Excel_Row, Entete_Col, Entete_Col + Entetes(Entete_Col_Cpt).Merged_Cols)
+            CellRange = New C1.C1Excel.XLCellRange(Excel_Row, Excel_Row, Entete_Col, Entete_Col + Math.Max(Entetes(Entete_Col_Cpt).Merged_Cols - 1, 0))
             If Entetes(Entete_Col_Cpt).Merged_Cols > 0 Then
                 ' The name and style are written into every covered cell so the borders and grey
                 ' fill apply across the whole merged area.
@@ -689,6 +692,7 @@ Page_Suivante:
             End If
 
             Document.DrawImage(pInfo(page).Image, Document.PageRectangle)
+            pInfo(page).Image.Dispose()
         Next page
 
         ' Save the document.

@@ -150,11 +150,14 @@ Public Class clsZip
 
     Dim __Zip As ICSharpCode.SharpZipLib.Zip.ZipFile
     __Zip = ICSharpCode.SharpZipLib.Zip.ZipFile.Create(Fichier_Zip)
-    __Zip.UseZip64 = UseZip64.Off
-    __Zip.BeginUpdate()
-    __Zip.Add(Fichier_a_Compresser, Nom_Fichier)
-    __Zip.CommitUpdate()
-    __Zip.Close()
+    Try
+      __Zip.UseZip64 = UseZip64.Off
+      __Zip.BeginUpdate()
+      __Zip.Add(Fichier_a_Compresser, Nom_Fichier)
+      __Zip.CommitUpdate()
+    Finally
+      __Zip.Close()
+    End Try
 
   End Sub
 
@@ -164,17 +167,16 @@ Public Class clsZip
   ''' </summary>
   Public Sub CreateZip()
 
+    Dim __FS As FileStream = Nothing
+    Dim __Byte() As Byte
+    Dim __LenChunk As Int64
+    Dim __FSNewFile As FileStream = Nothing
+    Dim __ZipOut As ZipOutputStream
+    Dim __NewEntry As ZipEntry
+    Dim __Counter As Integer
+    Dim __Bytes As Integer
+
     Try
-
-      Dim __FS As FileStream
-      Dim __Byte() As Byte
-      Dim __LenChunk As Int64
-      Dim __FSNewFile As FileStream
-      Dim __ZipOut As ZipOutputStream
-      Dim __NewEntry As ZipEntry
-      Dim __Counter As Integer
-      Dim __Bytes As Integer
-
 
       __FSNewFile = File.Create(_Zip_File)
       __Byte = New Byte(CInt(UnByte)) {}
@@ -186,29 +188,27 @@ Public Class clsZip
         __FS = New FileStream(Files(i).PhysicalFile, FileMode.Open, FileAccess.Read)
         __NewEntry = New ZipEntry(Files(i).MappedFile)
 
-        If __FS.Length > 0 Then
-          __ZipOut.Password = _Password
-          __ZipOut.PutNextEntry(__NewEntry)
-          __ZipOut.SetLevel(6)
+        ' An empty file gets its entry too, so a restore gives it back.
+        __ZipOut.Password = _Password
+        __ZipOut.PutNextEntry(__NewEntry)
+        __ZipOut.SetLevel(Math.Min(CInt(_Compression), 9))
 
-          __Counter = 0
-          Try
+        __Counter = 0
+        Try
 
-            Do While __Counter < __FS.Length
+          Do While __Counter < __FS.Length
 
-              __Bytes = __FS.Read(__Byte, 0, __Byte.Length)
-              __ZipOut.Write(__Byte, 0, __Bytes)
-              __Counter += __Bytes
+            __Bytes = __FS.Read(__Byte, 0, __Byte.Length)
+            __ZipOut.Write(__Byte, 0, __Bytes)
+            __Counter += __Bytes
 
-            Loop
+          Loop
 
-          Catch Ex2 As Exception
-            Throw Ex2
-          End Try
+        Catch Ex2 As Exception
+          Throw Ex2
+        End Try
 
-          __FS.Close()
-
-        End If
+        __FS.Close()
 
       Next
 
@@ -216,6 +216,10 @@ Public Class clsZip
       __ZipOut.Close()
 
     Catch Ex As Exception
+      ' The files are closed and the error goes to the caller: the archive is not complete.
+      If __FS IsNot Nothing Then __FS.Close()
+      If __FSNewFile IsNot Nothing Then __FSNewFile.Close()
+      Throw
     End Try
 
   End Sub
@@ -306,58 +310,61 @@ Public Class clsZip
     Dim VideFinded As Boolean = False
 
     Dim __ZipIn As ZipInputStream = New ZipInputStream(File.OpenRead(_Zip_File))
-    __ZipIn.Password = _Password
-    Dim __NewEntry As ZipEntry
-    __NewEntry = __ZipIn.GetNextEntry()
-
-    Do While Not __NewEntry Is Nothing
-
-      If LCase(__NewEntry.Name) = LCase(FileToExtract) Then
-        VideFinded = True
-        Exit Do
-      End If
+    Try
+      __ZipIn.Password = _Password
+      Dim __NewEntry As ZipEntry
       __NewEntry = __ZipIn.GetNextEntry()
 
-    Loop
+      Do While Not __NewEntry Is Nothing
 
-    If VideFinded Then
+        If LCase(__NewEntry.Name) = LCase(FileToExtract) Then
+          VideFinded = True
+          Exit Do
+        End If
+        __NewEntry = __ZipIn.GetNextEntry()
 
-      Dim filename() As String = FileToExtract.Split(Chr(92))
+      Loop
 
-      For j As Integer = 0 To filename.Length - 2
+      If VideFinded Then
 
-        If Not Directory.Exists(Folder & filename(j)) Then
-          Dim folderName As String = Folder
-          For i As Integer = 0 To j
-            folderName &= filename(i) & "\"
-          Next
-          Directory.CreateDirectory(folderName)
+        Dim filename() As String = FileToExtract.Split(Chr(92), "/"c)
+
+        For j As Integer = 0 To filename.Length - 2
+
+          If Not Directory.Exists(Folder & String.Join("\", filename, 0, j + 1)) Then
+            Dim folderName As String = Folder
+            For i As Integer = 0 To j
+              folderName &= filename(i) & "\"
+            Next
+            Directory.CreateDirectory(folderName)
+          End If
+
+        Next
+
+        If File.Exists(Folder & FileToExtract) Then
+          Try
+            File.Delete(Folder & FileToExtract)
+          Catch ex As Exception
+            Throw ex
+          End Try
         End If
 
-      Next
+        Using __FS = File.Create(Folder & FileToExtract)
 
-      If File.Exists(Folder & FileToExtract) Then
-        Try
-          File.Delete(Folder & FileToExtract)
-        Catch ex As Exception
-          Throw ex
-        End Try
+          Dim __LenChunk As Integer = 2048
+          Dim __Buffer As Byte() = New Byte(__LenChunk) {}
+          Do
+            __LenChunk = __ZipIn.Read(__Buffer, 0, __Buffer.Length)
+            If __LenChunk <= 0 Then Exit Do
+            __FS.Write(__Buffer, 0, __LenChunk)
+          Loop
+        End Using
+
       End If
 
-      Dim __FS = File.Create(Folder & FileToExtract)
-
-      Dim __LenChunk As Integer = 2048
-      Dim __Buffer As Byte() = New Byte(__LenChunk) {}
-      Do
-        __LenChunk = __ZipIn.Read(__Buffer, 0, __Buffer.Length)
-        If __LenChunk <= 0 Then Exit Do
-        __FS.Write(__Buffer, 0, __LenChunk)
-      Loop
-      __FS.Close()
-
-    End If
-
-    __ZipIn.Close()
+    Finally
+      __ZipIn.Close()
+    End Try
 
   End Sub
 
@@ -366,91 +373,22 @@ Public Class clsZip
     If Not Folder.EndsWith("\") Then Folder &= "\"
 
     Dim __ZipIn As ZipInputStream = New ZipInputStream(File.OpenRead(_Zip_File))
-    __ZipIn.Password = _Password
+    Try
+      __ZipIn.Password = _Password
 
-    Dim __NewEntry As ZipEntry
-    __NewEntry = __ZipIn.GetNextEntry()
-
-    Dim strFileName As String
-
-    Do While Not __NewEntry Is Nothing
-
-      strFileName = __NewEntry.Name
-
-      If EstDansDossier(Folder, Folder & strFileName) Then
-
-      Dim filename() As String = strFileName.Split(Chr(92))
-
-      Dim folderName As String = Folder
-
-      For s As Integer = 0 To filename.Length - 2
-
-        folderName &= filename(s)
-        If Not folderName.EndsWith("\") Then folderName &= "\"
-
-        If Not Directory.Exists(folderName) Then
-          Directory.CreateDirectory(folderName)
-
-        End If
-      Next
-
-      If File.Exists(Folder & strFileName) Then
-        Try
-          File.Delete(Folder & strFileName)
-        Catch ex As Exception
-          Throw ex
-        End Try
-      End If
-
-      Dim __FS = File.Create(Folder & strFileName)
-      Dim __LenChunk As Integer = 2048
-      Dim __Buffer As Byte() = New Byte(__LenChunk) {}
-      Do
-        __LenChunk = __ZipIn.Read(__Buffer, 0, __Buffer.Length)
-        If __LenChunk <= 0 Then Exit Do
-        __FS.Write(__Buffer, 0, __LenChunk)
-      Loop
-      __FS.Close()
-
-      End If
-
+      Dim __NewEntry As ZipEntry
       __NewEntry = __ZipIn.GetNextEntry()
 
-    Loop
-    __ZipIn.Close()
+      Dim strFileName As String
 
-  End Sub
+      Do While Not __NewEntry Is Nothing
 
-  Public Sub ExtractAll(ByVal Folder As String, ByVal ExcludeFiles() As String)
-    If Folder = "" Then Return
-    If Not Folder.EndsWith("\") Then Folder &= "\"
+        strFileName = __NewEntry.Name
 
-    Dim __ZipIn As ZipInputStream = New ZipInputStream(File.OpenRead(_Zip_File))
-    __ZipIn.Password = _Password
+        ' A folder entry ("sub/") writes no file: its folders are made for the files in it.
+        If __NewEntry.IsFile AndAlso EstDansDossier(Folder, Folder & strFileName) Then
 
-    Dim __NewEntry As ZipEntry
-    __NewEntry = __ZipIn.GetNextEntry()
-
-    Dim strFileName As String
-    Dim i As Integer
-    Dim exclude As Boolean = False
-
-    Do While Not __NewEntry Is Nothing
-
-      strFileName = __NewEntry.Name
-
-      exclude = False
-      For i = 0 To ExcludeFiles.Length - 1
-
-        If LCase(strFileName) = LCase(ExcludeFiles(i)) Then
-          exclude = True
-          Exit For
-        End If
-
-      Next
-
-      If Not exclude AndAlso EstDansDossier(Folder, Folder & strFileName) Then
-        Dim filename() As String = strFileName.Split(Chr(92))
+        Dim filename() As String = strFileName.Split(Chr(92), "/"c)
 
         Dim folderName As String = Folder
 
@@ -473,21 +411,97 @@ Public Class clsZip
           End Try
         End If
 
-        Dim __FS = File.Create(Folder & strFileName)
-        Dim __LenChunk As Integer = 2048
-        Dim __Buffer As Byte() = New Byte(__LenChunk) {}
-        Do
-          __LenChunk = __ZipIn.Read(__Buffer, 0, __Buffer.Length)
-          If __LenChunk <= 0 Then Exit Do
-          __FS.Write(__Buffer, 0, __LenChunk)
-        Loop
-        __FS.Close()
-      End If
+        Using __FS = File.Create(Folder & strFileName)
+          Dim __LenChunk As Integer = 2048
+          Dim __Buffer As Byte() = New Byte(__LenChunk) {}
+          Do
+            __LenChunk = __ZipIn.Read(__Buffer, 0, __Buffer.Length)
+            If __LenChunk <= 0 Then Exit Do
+            __FS.Write(__Buffer, 0, __LenChunk)
+          Loop
+        End Using
 
+        End If
+
+        __NewEntry = __ZipIn.GetNextEntry()
+
+      Loop
+    Finally
+      __ZipIn.Close()
+    End Try
+
+  End Sub
+
+  Public Sub ExtractAll(ByVal Folder As String, ByVal ExcludeFiles() As String)
+    If Folder = "" Then Return
+    If Not Folder.EndsWith("\") Then Folder &= "\"
+
+    Dim __ZipIn As ZipInputStream = New ZipInputStream(File.OpenRead(_Zip_File))
+    Try
+      __ZipIn.Password = _Password
+
+      Dim __NewEntry As ZipEntry
       __NewEntry = __ZipIn.GetNextEntry()
 
-    Loop
-    __ZipIn.Close()
+      Dim strFileName As String
+      Dim i As Integer
+      Dim exclude As Boolean = False
+
+      Do While Not __NewEntry Is Nothing
+
+        strFileName = __NewEntry.Name
+
+        exclude = False
+        For i = 0 To ExcludeFiles.Length - 1
+
+          If LCase(strFileName) = LCase(ExcludeFiles(i)) Then
+            exclude = True
+            Exit For
+          End If
+
+        Next
+
+        If Not exclude AndAlso __NewEntry.IsFile AndAlso EstDansDossier(Folder, Folder & strFileName) Then
+          Dim filename() As String = strFileName.Split(Chr(92), "/"c)
+
+          Dim folderName As String = Folder
+
+          For s As Integer = 0 To filename.Length - 2
+
+            folderName &= filename(s)
+            If Not folderName.EndsWith("\") Then folderName &= "\"
+
+            If Not Directory.Exists(folderName) Then
+              Directory.CreateDirectory(folderName)
+
+            End If
+          Next
+
+          If File.Exists(Folder & strFileName) Then
+            Try
+              File.Delete(Folder & strFileName)
+            Catch ex As Exception
+              Throw ex
+            End Try
+          End If
+
+          Using __FS = File.Create(Folder & strFileName)
+            Dim __LenChunk As Integer = 2048
+            Dim __Buffer As Byte() = New Byte(__LenChunk) {}
+            Do
+              __LenChunk = __ZipIn.Read(__Buffer, 0, __Buffer.Length)
+              If __LenChunk <= 0 Then Exit Do
+              __FS.Write(__Buffer, 0, __LenChunk)
+            Loop
+          End Using
+        End If
+
+        __NewEntry = __ZipIn.GetNextEntry()
+
+      Loop
+    Finally
+      __ZipIn.Close()
+    End Try
 
   End Sub
 

@@ -123,4 +123,75 @@ Public Class SeulsTests
         File.Delete(Temoin) : File.Delete(Fichier)
     End Sub
 
+    <Fact>
+    Public Sub Export_Excel_garde_toutes_les_colonnes_d_un_entete_fusionne()
+        Dim Grille As New C1FlexGrid With {.Size = New Size(400, 200)}
+        For Each Nom As String In {"Nom", "Prenom", "Ville"}
+            Dim Col As Column = Grille.Cols.Add : Col.Name = Nom : Col.Caption = Nom
+        Next
+        Grille.MergedRanges.Add(New CellRange With {.r1 = 0, .c1 = 0, .r2 = 0, .c2 = 1})
+        Grille.Rows.Count = Grille.Rows.Fixed + 1
+        Grille(1, "Nom") = "Durand" : Grille(1, "Prenom") = "Paul" : Grille(1, "Ville") = "Lyon"
+        Dim Xls As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".xls")
+
+        Dim Export As New clsExport(Grille, False, True)
+        Export.Excel(Xls, False)
+        Dim Classeur As NPOI.SS.UserModel.IWorkbook
+        Using Flux As New FileStream(Xls, FileMode.Open, FileAccess.Read)
+            Classeur = New NPOI.HSSF.UserModel.HSSFWorkbook(Flux)
+        End Using
+        Dim Feuille As NPOI.SS.UserModel.ISheet = Classeur.GetSheetAt(0)
+        Dim Ligne As NPOI.SS.UserModel.IRow = Feuille.GetRow(Feuille.LastRowNum)
+        Assert.Equal({"Durand", "Paul", "Lyon"}, {0, 1, 2}.Select(Function(c) Ligne.GetCell(c).StringCellValue))
+        ' L'entête fusionné couvre ses deux colonnes, pas celle de Ville.
+        Assert.Equal(1, Feuille.NumMergedRegions)
+        Assert.Equal(0, Feuille.GetMergedRegion(0).FirstColumn)
+        Assert.Equal(1, Feuille.GetMergedRegion(0).LastColumn)
+        Assert.Equal("Ville", Feuille.GetRow(Feuille.LastRowNum - 1).GetCell(2).StringCellValue)
+        Classeur.Close()
+        File.Delete(Xls)
+    End Sub
+
+    <Fact>
+    Public Sub Sauvegarde_d_un_fichier_manquant_signale_l_erreur()
+        Dim Fichier As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".zip")
+        Dim Zip As New clsZip(Fichier, "mdp")
+        Zip.AddFile(Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString & ".txt"), "absent.txt")
+        Assert.ThrowsAny(Of Exception)(Sub() Zip.CreateZip())
+        File.Delete(Fichier)
+    End Sub
+
+    <Fact>
+    Public Sub Restauration_d_une_archive_a_sous_dossier_cree_le_sous_dossier()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)
+        Dim Fichier As String = Dossier & ".zip"
+        Using Sortie As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(Fichier))
+            Sortie.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry("sous/"))
+            Sortie.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry("sous/a.txt"))
+            Sortie.Write({65, 66}, 0, 2)
+        End Using
+        Directory.CreateDirectory(Dossier)
+
+        Dim Zip As New clsZip(Fichier)
+        Zip.ExtractAll(Dossier)
+        Assert.Equal("AB", File.ReadAllText(Path.Combine(Dossier, "sous", "a.txt")))
+        Directory.Delete(Dossier, True) : File.Delete(Fichier)
+    End Sub
+
+    <Fact>
+    Public Sub Extraction_d_un_chemin_qui_repete_un_dossier()
+        Dim Dossier As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)
+        Dim Fichier As String = Dossier & ".zip"
+        Using Sortie As New ICSharpCode.SharpZipLib.Zip.ZipOutputStream(File.Create(Fichier))
+            Sortie.PutNextEntry(New ICSharpCode.SharpZipLib.Zip.ZipEntry("a/b/a/f.txt"))
+            Sortie.Write({65}, 0, 1)
+        End Using
+        Directory.CreateDirectory(Dossier)
+
+        Dim Zip As New clsZip(Fichier)
+        Zip.Extract("a/b/a/f.txt", Dossier)
+        Assert.Equal("A", File.ReadAllText(Path.Combine(Dossier, "a", "b", "a", "f.txt")))
+        Directory.Delete(Dossier, True) : File.Delete(Fichier)
+    End Sub
+
 End Class

@@ -89,7 +89,7 @@ Friend Module ModFlexgrid
         For a = 0 To Tab.Cols.Count - 1
             If Tab.Cols(a).IsVisible And _
                a <> Fixed_Col Then
-                Val += Tab.Cols(a).Width
+                Val += Tab.Cols(a).WidthDisplay
             End If
         Next
 

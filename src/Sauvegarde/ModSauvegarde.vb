@@ -9,7 +9,12 @@ Public Module ModSauvegarde
             "Sauvegarde " & Now.ToString("yyyy-MM-dd") & "." & SAUVEGARDE_Extension, "Sauvegarde", SAUVEGARDE_Extension, _
             "Sauvegarder les données...")
         If Fichier = "" Then Exit Sub
-        Sauvegarder(Fichier)
+        Try
+            Sauvegarder(Fichier)
+        Catch ex As Exception
+            MsgBox("Une erreur s'est produite lors de la sauvegarde : " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Allarex-Chèque")
+            Exit Sub
+        End Try
         MsgBox("La sauvegarde a été effectuée.", MsgBoxStyle.Information, "Allarex-Chèque")
     End Sub
 

@@ -188,27 +188,31 @@ Public Class clsZip
         __FS = New FileStream(Files(i).PhysicalFile, FileMode.Open, FileAccess.Read)
         __NewEntry = New ZipEntry(Files(i).MappedFile)
 
-        ' An empty file gets its entry too, so a restore gives it back.
-        __ZipOut.Password = _Password
-        __ZipOut.PutNextEntry(__NewEntry)
-        __ZipOut.SetLevel(Math.Min(CInt(_Compression), 9))
+        If __FS.Length > 0 Then
+          __ZipOut.Password = _Password
+          __ZipOut.PutNextEntry(__NewEntry)
+          __ZipOut.SetLevel(Math.Min(CInt(_Compression), 9))
 
-        __Counter = 0
-        Try
+          __Counter = 0
+          Try
 
-          Do While __Counter < __FS.Length
+            Do While __Counter < __FS.Length
 
-            __Bytes = __FS.Read(__Byte, 0, __Byte.Length)
-            __ZipOut.Write(__Byte, 0, __Bytes)
-            __Counter += __Bytes
+              __Bytes = __FS.Read(__Byte, 0, __Byte.Length)
+              __ZipOut.Write(__Byte, 0, __Bytes)
+              __Counter += __Bytes
 
-          Loop
+            Loop
 
-        Catch Ex2 As Exception
-          Throw Ex2
-        End Try
+          Catch Ex2 As Exception
+            Throw Ex2
+          End Try
 
-        __FS.Close()
+          __FS.Close()
+
+        Else
+          __FS.Close()
+        End If
 
       Next
 

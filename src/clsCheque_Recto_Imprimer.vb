@@ -298,7 +298,10 @@ Public Class clsCheque_Recto_Imprimer
                     rot_IMAGE = FichierToImage(DataFolderGet() & SIGNATURE_Path)
                     ' The resize target is ten times the zone size in millimetres, so a 40 × 15 mm
                     ' zone gives 400 × 150. The image is still drawn into the adapted zone.
-                    ModImpression_Rotate90.Image(e, Redimensionner(rot_IMAGE, New Rectangle(CInt(rot_Zone.X), CInt(rot_Zone.Y), CInt(rot_Zone.Width * 10), CInt(rot_Zone.Height * 10))), Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone)
+                    Using rot_Signature As System.Drawing.Image = Redimensionner(rot_IMAGE, New Rectangle(CInt(rot_Zone.X), CInt(rot_Zone.Y), CInt(rot_Zone.Width * 10), CInt(rot_Zone.Height * 10)))
+                        ModImpression_Rotate90.Image(e, rot_Signature, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone)
+                    End Using
+                    rot_IMAGE.Dispose()
                 End If
             End If
         End If
@@ -328,15 +331,17 @@ Public Class clsCheque_Recto_Imprimer
             rot_Point1.Y -= rot_Zone.Height * (10 / 100)
             rot_Point2.X += rot_Zone.Width * (10 / 100)
             rot_Point2.Y += rot_Zone.Height * (10 / 100)
-            Ligne(e, New Pen(Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, rot_Pen), Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            Dim rot_Crayon As New Pen(Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, rot_Pen)
+            Ligne(e, rot_Crayon, Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
             ' Each further line is the previous one shifted right by the same spacing, giving
             ' three parallel lines in all.
             rot_Point1.X += rot_Ordonnee
             rot_Point2.X += rot_Ordonnee
-            Ligne(e, New Pen(Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, rot_Pen), Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            Ligne(e, rot_Crayon, Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
             rot_Point1.X += rot_Ordonnee
             rot_Point2.X += rot_Ordonnee
-            Ligne(e, New Pen(Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, rot_Pen), Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            Ligne(e, rot_Crayon, Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            rot_Crayon.Dispose()
 
             ' The crossing text is centred on the whole cheque, not on a configured zone.
             If Opener.txtCHEQUE_BARRE_Texte.Text <> "" Then

@@ -98,6 +98,7 @@ Public Class clsCheque_Verso_Imprimer
                             Dim Dim_FROM = New Rectangle(CInt(Image_Zone.X), CInt(Image_Zone.Y), CInt(Image_Zone.Width * 10), CInt(Image_Zone.Height * 10))
 
                             Logo = Dimension.ModImagerie_Dimension.Redimensionner(RES, Dim_FROM)  'ModImagerie_Dimension
+                            RES.Dispose()
                         End If
                     End If
                 End If
@@ -163,7 +164,7 @@ Public Class clsCheque_Verso_Imprimer
             End Select
             Select Case Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y
                 Case Impression.ModImpression.eAlign_Y.Haut
-                    Image_Zone.Y = Hauteur
+                    Image_Zone.Y = 1 + Hauteur
                 Case Impression.ModImpression.eAlign_Y.Centre
                     Image_Zone.Y = (CHEQUE_Zone.Height - Hauteur - Image_Zone.Height) / 2 + Hauteur
                 Case Impression.ModImpression.eAlign_Y.Bas
@@ -229,6 +230,7 @@ Public Class clsCheque_Verso_Imprimer
                 Impression.Rotate90.ModImpression_Rotate90.Image(e, Logo, Rectangle_Adpatateur(Image_Zone), CHEQUE_Zone)
             End If
         End If
+        If Not IsNothing(Logo) Then Logo.Dispose()
     End Sub
 
 

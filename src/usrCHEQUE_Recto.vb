@@ -540,7 +540,9 @@ Public Class usrCHEQUE_Recto
                 ' RECTO_Police must be set before a positive amount is painted, because its
                 ' FontFamily is read here. The figures use a font two points larger than the other
                 ' text.
-                Image = TexteToImage(Texte, New Font(RECTO_Police.FontFamily, RECTO_Police.Size + 2, RECTO_Police.Style), RECTO_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
+                Using Police As New Font(RECTO_Police.FontFamily, RECTO_Police.Size + 2, RECTO_Police.Style)
+                    Image = TexteToImage(Texte, Police, RECTO_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
+                End Using
                 ' The figures are aligned to the right of the zone and centred on its height.
                 e.Graphics.DrawImage(Image, Rectangle.Right - Image.Width, CInt(Rectangle.Top + ((Rectangle.Height - Image.Height) / 2)))
 
@@ -609,7 +611,9 @@ Public Class usrCHEQUE_Recto
                     If Rectangle_Inside(Rectangle) Then
                         ' The signature is stretched to the scaled zone, and the dotted border is
                         ' drawn over it.
-                        e.Graphics.DrawImage(Redimensionner(RECTO_SIGNATURE_Image, Rectangle), Rectangle)
+                        Using Signature As Image = Redimensionner(RECTO_SIGNATURE_Image, Rectangle)
+                            e.Graphics.DrawImage(Signature, Rectangle)
+                        End Using
                         e.Graphics.DrawRectangle(BordureColor, Rectangle)
                     End If
                 End If
@@ -643,15 +647,17 @@ Public Class usrCHEQUE_Recto
             Pivot_Fin.X = CInt(Pivot_Fin.X + Rectangle.Width * 0.1)
             Pivot_Fin.Y = CInt(Pivot_Fin.Y + Rectangle.Height * 0.1)
 
-            e.Graphics.DrawLine(New Pen(CHEQUE_BARRE_Couleur, Largeur), Pivot_Debut, Pivot_Fin)
+            Dim BarreColor As New Pen(CHEQUE_BARRE_Couleur, Largeur)
+            e.Graphics.DrawLine(BarreColor, Pivot_Debut, Pivot_Fin)
 
             Pivot_Debut.X = CInt(Pivot_Debut.X + LargeurUnite)
             Pivot_Fin.X = CInt(Pivot_Fin.X + LargeurUnite)
-            e.Graphics.DrawLine(New Pen(CHEQUE_BARRE_Couleur, Largeur), Pivot_Debut, Pivot_Fin)
+            e.Graphics.DrawLine(BarreColor, Pivot_Debut, Pivot_Fin)
 
             Pivot_Debut.X = CInt(Pivot_Debut.X + LargeurUnite)
             Pivot_Fin.X = CInt(Pivot_Fin.X + LargeurUnite)
-            e.Graphics.DrawLine(New Pen(CHEQUE_BARRE_Couleur, Largeur), Pivot_Debut, Pivot_Fin)
+            e.Graphics.DrawLine(BarreColor, Pivot_Debut, Pivot_Fin)
+            BarreColor.Dispose()
 
             ' A text that is Nothing counts as empty here as well. The text is centred over the
             ' whole cheque, not over the lines.

@@ -319,7 +319,7 @@ Public Class usrCHEQUE_Verso
             End Select
             Select Case VERSO_Align_Y
                 Case eAlign_Y.Haut
-                    Zone.Y = Textes_Image.Height
+                    Zone.Y = 1 + Textes_Image.Height
                 Case eAlign_Y.Centre
                     Zone.Y = (Zone.Height - Textes_Image.Height - Signature_Image.Height) / 2 + Textes_Image.Height
                 Case eAlign_Y.Bas
@@ -386,9 +386,11 @@ Public Class usrCHEQUE_Verso
             End If
         End If
 
-        ' The brush holds a GDI+ handle and is released at the end of each paint.
+        ' The brush and the images hold GDI+ handles and are released at the end of each paint.
         LinearBrush.Dispose()
         LinearBrush = Nothing
+        If Not IsNothing(Signature_Image) Then Signature_Image.Dispose()
+        If Not IsNothing(Textes_Image) Then Textes_Image.Dispose()
     End Sub
     ''' <summary>
     ''' Converts a mm rectangle relative to the cheque into panel pixels: scale by the factor, then

@@ -31,6 +31,7 @@ Public Class usrPanel
         End Get
         Set(value As Color)
             _BorderColor = value
+            Me.Invalidate()
         End Set
     End Property
 

@@ -192,6 +192,49 @@ Public Class ParcoursTests
         Assert.Equal(Color.White.ToArgb, Image.GetPixel(0, 0).ToArgb)
     End Sub
 
+    ''' <summary>
+    ''' L'image est lue sans retenir son fichier : ouvert ailleurs en lecture, il se lit ; sans
+    ''' image, il se réécrit aussitôt après l'erreur.
+    ''' </summary>
+    <Fact>
+    Public Sub Image_Lue_Sans_Retenir_Son_Fichier()
+        Dim Fichier As String = Path.GetTempFileName()
+        Using Image As New Bitmap(4, 2)
+            Image.Save(Fichier, Imaging.ImageFormat.Png)
+        End Using
+        Using Ouvert As New FileStream(Fichier, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Using Lue As Image = Imagerie.ModImagerie.FichierToImage(Fichier)
+                Assert.Equal(New Size(4, 2), Lue.Size)
+            End Using
+        End Using
+
+        File.WriteAllText(Fichier, "pas une image")
+        Assert.ThrowsAny(Of ArgumentException)(Function() Imagerie.ModImagerie.FichierToImage(Fichier))
+        File.WriteAllText(Fichier, "réécrit")
+        File.Delete(Fichier)
+    End Sub
+
+    ''' <summary>Plus allongée que la zone, l'image y tient entière : 400x100 dans 300x50 donne 200x50 entre deux bandes du fond.</summary>
+    <Fact>
+    Public Sub Image_Redimensionnee_Tient_Dans_La_Zone()
+        Dim Source As String = Path.GetTempFileName(), Destination As String = Path.GetTempFileName()
+        Using Image As New Bitmap(400, 100)
+            Using Dessin As Graphics = Graphics.FromImage(Image)
+                Dessin.Clear(Color.Red)
+            End Using
+            Image.Save(Source, Imaging.ImageFormat.Png)
+        End Using
+
+        Imagerie.Dimension.ModImagerie_Dimension.Redimensionner(Source, Destination, 300, 50, Brushes.White, Imaging.ImageFormat.Png)
+
+        Using Resultat As New Bitmap(Destination)
+            Assert.Equal(New Size(300, 50), Resultat.Size)
+            Assert.Equal(Color.White.ToArgb, Resultat.GetPixel(20, 25).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, Resultat.GetPixel(150, 25).ToArgb)
+        End Using
+        File.Delete(Source) : File.Delete(Destination)
+    End Sub
+
     Private Shared ReadOnly Hasard As New Random
 
     Private Shared Function Banque_Creer(ByVal Num_Last As Integer) As Long

@@ -15,12 +15,20 @@ Friend Module ModImagerie
         Dim FS As FileStream
         Dim Img As Image
 
-        ' FileMode.Open throws when the file does not exist.
-        FS = New FileStream(Fichier, FileMode.Open)
-        Img = Image.FromStream(FS)
-        FS.Close()
-        FS.Dispose()
-        FS = Nothing
+        ' FileMode.Open throws when the file does not exist. The file is only read, and closed
+        ' even when it holds no image.
+        FS = New FileStream(Fichier, FileMode.Open, FileAccess.Read)
+        Try
+            ' The image reads its stream for as long as it lives: it gets a copy in memory.
+            Dim Copie As New MemoryStream
+            FS.CopyTo(Copie)
+            Copie.Position = 0
+            Img = Image.FromStream(Copie)
+        Finally
+            FS.Close()
+            FS.Dispose()
+            FS = Nothing
+        End Try
         Return Img
     End Function
 
@@ -45,6 +53,8 @@ Friend Module ModImagerie
         'Etape 2 : Créer l'image
         myGraphic.SmoothingMode = SmoothingMode.AntiAlias
         myGraphic.FillRectangle(myBrush, 0, 0, 100, 100)
+        myGraphic.Dispose()
+        myBrush.Dispose()
         Return Bmp
 
     End Function
@@ -82,6 +92,7 @@ Friend Module ModImagerie
         MyGraphics.DrawImage(Img, New Rectangle(0, 0, Img.Width, Img.Height), 0, 0, _
             Img.Width, Img.Height, GraphicsUnit.Pixel, MyImageAttributes)
         MyGraphics.Dispose()
+        MyImageAttributes.Dispose()
         Return Bmp
     End Function
 

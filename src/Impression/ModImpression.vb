@@ -317,12 +317,15 @@ Public Module ModImpression
         Graph.TextRenderingHint = SD.Text.TextRenderingHint.AntiAliasGridFit
 
         Dim sf As New SD.StringFormat
+        Dim Pinceau As New SD.SolidBrush(Couleur)
         sf.Alignment = Align_X
 
-        Graph.DrawString(Texte, Police, New SD.SolidBrush(Couleur), New RectangleF(0, 0, Largeur, Longueur), sf)
+        Graph.DrawString(Texte, Police, Pinceau, New RectangleF(0, 0, Largeur, Longueur), sf)
 
         sf.Dispose()
         sf = Nothing
+        Pinceau.Dispose()
+        Pinceau = Nothing
 
         Graph.Dispose()
         Graph = Nothing

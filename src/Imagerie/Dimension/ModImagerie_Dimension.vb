@@ -89,10 +89,10 @@ Friend Module ModImagerie_Dimension
                 ZoneY = ImageSizeY
             End If
         Else
-            ' With both sides given, the image is scaled on its longer side and centred in exactly
-            ' Largeur x Hauteur. For example, 400x300 into 200x200 gives 200x150 with 25 px bands
-            ' above and below.
-            If Img.Size.Width > Img.Size.Height Then
+            ' With both sides given, the image is scaled on the side that the zone limits first
+            ' and centred in exactly Largeur x Hauteur. For example, 400x300 into 200x200 gives
+            ' 200x150 with 25 px bands above and below, and 400x100 into 300x50 gives 200x50.
+            If Img.Size.Width * Hauteur > Img.Size.Height * Largeur Then
                 'Redimensionnement de l'image à la Largeur maximum
                 ImageSizeX = Largeur
                 ImageSizeY = ((Img.Size.Height * Largeur) / Img.Size.Width)
@@ -122,19 +122,22 @@ Friend Module ModImagerie_Dimension
         objGraphics.Dispose()
         ' The format is compared by reference to the shared Jpeg instance. Any other ImageFormat
         ' object is saved with the default encoder settings.
-        If Format Is Imaging.ImageFormat.Jpeg Then
-            'Enregistrement de l'image Qualité 80%
-            Dim jgpEncoder As ImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
-            Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
-            Dim myEncoderParameters As New EncoderParameters(1)
-            Dim myEncoderParameter As New EncoderParameter(myEncoder, 80L)
-            myEncoderParameters.Param(0) = myEncoderParameter
-            ImgResult.Save(Destination, jgpEncoder, myEncoderParameters)
-        Else
-            ImgResult.Save(Destination, Format)
+        Try
+            If Format Is Imaging.ImageFormat.Jpeg Then
+                'Enregistrement de l'image Qualité 80%
+                Dim jgpEncoder As ImageCodecInfo = GetEncoder(Imaging.ImageFormat.Jpeg)
+                Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
+                Dim myEncoderParameters As New EncoderParameters(1)
+                Dim myEncoderParameter As New EncoderParameter(myEncoder, 80L)
+                myEncoderParameters.Param(0) = myEncoderParameter
+                ImgResult.Save(Destination, jgpEncoder, myEncoderParameters)
+            Else
+                ImgResult.Save(Destination, Format)
+            End If
+        Finally
             ImgResult.Dispose()
-        End If
-        Img.Dispose()
+            Img.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -188,6 +191,7 @@ Friend Module ModImagerie_Dimension
         objGraphics.Dispose()
         ' The returned image is a clone of ImgResult; the img passed in is not disposed here.
         img = DirectCast(ImgResult.Clone(), Image)
+        ImgResult.Dispose()
         Bipmap.Dispose()
         Return img
     End Function
@@ -245,19 +249,22 @@ Friend Module ModImagerie_Dimension
         Y = (ZoneY - ImageSizeY) \ 2
         objGraphics.DrawImage(Img, X, Y, ImageSizeX, ImageSizeY)
         objGraphics.Dispose()
-        If Format Is System.Drawing.Imaging.ImageFormat.Jpeg Then
-            'Enregistrement de l'image Qualité 80%
-            Dim jgpEncoder As ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
-            Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
-            Dim myEncoderParameters As New EncoderParameters(1)
-            Dim myEncoderParameter As New EncoderParameter(myEncoder, 80L)
-            myEncoderParameters.Param(0) = myEncoderParameter
-            ImgResult.Save(Destination, jgpEncoder, myEncoderParameters)
-        Else
-            ImgResult.Save(Destination, Format)
+        Try
+            If Format Is System.Drawing.Imaging.ImageFormat.Jpeg Then
+                'Enregistrement de l'image Qualité 80%
+                Dim jgpEncoder As ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
+                Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
+                Dim myEncoderParameters As New EncoderParameters(1)
+                Dim myEncoderParameter As New EncoderParameter(myEncoder, 80L)
+                myEncoderParameters.Param(0) = myEncoderParameter
+                ImgResult.Save(Destination, jgpEncoder, myEncoderParameters)
+            Else
+                ImgResult.Save(Destination, Format)
+            End If
+        Finally
             ImgResult.Dispose()
-        End If
-        Img.Dispose()
+            Img.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -329,19 +336,22 @@ Friend Module ModImagerie_Dimension
         'Positionnement de l'image
         objGraphics.DrawImage(Img, 0, 0, ZoneX, ZoneY)
         objGraphics.Dispose()
-        If Format Is System.Drawing.Imaging.ImageFormat.Jpeg Then
-            'Enregistrement de l'image Qualité 80%
-            Dim jgpEncoder As ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
-            Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
-            Dim myEncoderParameters As New EncoderParameters(1)
-            Dim myEncoderParameter As New EncoderParameter(myEncoder, 80L)
-            myEncoderParameters.Param(0) = myEncoderParameter
-            ImgResult.Save(Destination, jgpEncoder, myEncoderParameters)
-        Else
-            ImgResult.Save(Destination, Format)
+        Try
+            If Format Is System.Drawing.Imaging.ImageFormat.Jpeg Then
+                'Enregistrement de l'image Qualité 80%
+                Dim jgpEncoder As ImageCodecInfo = GetEncoder(System.Drawing.Imaging.ImageFormat.Jpeg)
+                Dim myEncoder As System.Drawing.Imaging.Encoder = System.Drawing.Imaging.Encoder.Quality
+                Dim myEncoderParameters As New EncoderParameters(1)
+                Dim myEncoderParameter As New EncoderParameter(myEncoder, 80L)
+                myEncoderParameters.Param(0) = myEncoderParameter
+                ImgResult.Save(Destination, jgpEncoder, myEncoderParameters)
+            Else
+                ImgResult.Save(Destination, Format)
+            End If
+        Finally
             ImgResult.Dispose()
-        End If
-        Img.Dispose()
+            Img.Dispose()
+        End Try
     End Sub
 
 End Module

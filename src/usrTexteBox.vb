@@ -173,7 +173,7 @@ Public Class usrTexteBox
     End Sub
 
     ''' <summary>
-    ''' Control, Alt and the listed editing or navigation keys let the next KeyPress through
+    ''' Modifiers and the listed editing or navigation keys let the next KeyPress through
     ''' unfiltered. Without this, Backspace and Enter would arrive as characters outside the allowed
     ''' sets and be swallowed.
     ''' </summary>
@@ -183,6 +183,10 @@ Public Class usrTexteBox
             Exit Sub
         End If
         If e.Alt Then
+            Keypress_Ignore = True
+            Exit Sub
+        End If
+        If e.Shift Then
             Keypress_Ignore = True
             Exit Sub
         End If

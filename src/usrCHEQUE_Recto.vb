@@ -493,6 +493,7 @@ Public Class usrCHEQUE_Recto
                 Texte = CHEQUE_SECURITE_Caractere & CHEQUE_Ordre & CHEQUE_SECURITE_Caractere
                 Image = TexteToImage(Texte, RECTO_Police, RECTO_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
                 e.Graphics.DrawImage(Image, Rectangle.Left, Rectangle.Top + (Rectangle.Height - Image.Height))
+                Image.Dispose()
             End If
         End If
 
@@ -509,6 +510,7 @@ Public Class usrCHEQUE_Recto
                 Texte = CHEQUE_Date
                 Image = TexteToImage(Texte, RECTO_Police, RECTO_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
                 e.Graphics.DrawImage(Image, Rectangle.Left, Rectangle.Top + (Rectangle.Height - Image.Height))
+                Image.Dispose()
             End If
         End If
 
@@ -525,6 +527,7 @@ Public Class usrCHEQUE_Recto
                 Texte = CHEQUE_Ville
                 Image = TexteToImage(Texte, RECTO_Police, RECTO_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
                 e.Graphics.DrawImage(Image, Rectangle.Left, Rectangle.Top + (Rectangle.Height - Image.Height))
+                Image.Dispose()
             End If
         End If
 
@@ -545,6 +548,7 @@ Public Class usrCHEQUE_Recto
                 End Using
                 ' The figures are aligned to the right of the zone and centred on its height.
                 e.Graphics.DrawImage(Image, Rectangle.Right - Image.Width, CInt(Rectangle.Top + ((Rectangle.Height - Image.Height) / 2)))
+                Image.Dispose()
 
                 ' Words are only drawn in zones that passed Rectangle_Inside above, so if the
                 ' first zone is outside the cheque there are no words at all.
@@ -577,6 +581,7 @@ Public Class usrCHEQUE_Recto
                             e.Graphics.DrawImage(Image, Rectangle.Left, Rectangle.Top + (Rectangle.Height - Image.Height))
                             i += 1
                             O += Image.Width
+                            Image.Dispose()
                         End While
 
                         Rectangle = Rectangle_Adapteur(New Rectangle(ZONE_MONTANT_Lettre_02.X, ZONE_MONTANT_Lettre_02.Y, ZONE_MONTANT_Lettre_02.Width, ZONE_MONTANT_Lettre_02.Height))
@@ -590,6 +595,7 @@ Public Class usrCHEQUE_Recto
                             e.Graphics.DrawImage(Image, Rectangle.Left, Rectangle.Top + (Rectangle.Height - Image.Height))
                             i += 1
                             O += Image.Width
+                            Image.Dispose()
                         End While
                     Else
                         ' With only the first zone usable, the whole text is drawn as one image at
@@ -598,6 +604,7 @@ Public Class usrCHEQUE_Recto
                         Texte = CHEQUE_SECURITE_Caractere & ModLettre.FromNombre(CHEQUE_Montant, DEVISE_Entier, DEVISE_Decimale) & CHEQUE_SECURITE_Caractere
                         Image = TexteToImage(Texte, RECTO_Police, RECTO_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
                         e.Graphics.DrawImage(Image, Rectangle.Left, Rectangle.Top + (Rectangle.Height - Image.Height))
+                        Image.Dispose()
                     End If
                 End If
             End If
@@ -665,6 +672,7 @@ Public Class usrCHEQUE_Recto
                 Texte = CHEQUE_BARRE_Texte
                 Image = TexteToImage(Texte, CHEQUE_BARRE_Police, CHEQUE_BARRE_Couleur, Me, CHEQUE_Zone_Facteur, ModImpression.eAlign_X.Gauche)
                 e.Graphics.DrawImage(Image, CInt(Rectangle.Left + ((Rectangle.Width - Image.Width) / 2)), CInt(Rectangle.Top + ((Rectangle.Height - Image.Height) / 2)))
+                Image.Dispose()
             End If
         End If
 

@@ -36,7 +36,7 @@ Namespace Fichiers.Selecteur.Ouvrir
         End Function
 
         Public Function Image() As String
-            Dim Ext As String = ""
+            Dim Sel As String = ""
             Dim OFD As New OpenFileDialog
             OFD.AutoUpgradeEnabled = True
             OFD.AddExtension = True
@@ -50,17 +50,17 @@ Namespace Fichiers.Selecteur.Ouvrir
             OFD.Title = "Veuillez choisir une image..."
 
             If OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Ext = OFD.FileName
+                Sel = OFD.FileName
             End If
 
             OFD.Dispose()
             OFD = Nothing
 
-            Return Ext
+            Return Sel
         End Function
 
         Public Function Excel() As String
-            Dim Ext As String = ""
+            Dim Sel As String = ""
             Dim OFD As New OpenFileDialog
             OFD.AutoUpgradeEnabled = True
             OFD.AddExtension = True
@@ -74,13 +74,13 @@ Namespace Fichiers.Selecteur.Ouvrir
             OFD.Title = "Sélectionner un fichier Excel..."
 
             If OFD.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Ext = OFD.FileName
+                Sel = OFD.FileName
             End If
 
             OFD.Dispose()
             OFD = Nothing
 
-            Return Ext
+            Return Sel
         End Function
 
         ''' <summary>

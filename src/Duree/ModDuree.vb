@@ -82,7 +82,7 @@ Namespace Duree
             Dim Valeur As Integer
 
             ' Any conversion error, including a string with no ':', returns 0.
-            On Error GoTo L0
+            On Error GoTo Erreur
 
             ' InStr is 1-based, so Substring(InStr) starts just after the ':'. "1:30" gives 30 + 1
             ' * 60 = 90.
@@ -90,7 +90,7 @@ Namespace Duree
             Valeur += Duree.Substring(0, InStr(Duree, ":") - 1) * 60
             Return Valeur
 
-L0:
+Erreur:
             Return 0
 
         End Function

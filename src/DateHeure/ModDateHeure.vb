@@ -9,7 +9,7 @@ Namespace DateHeure
             Dim Jour As Integer = 0
             Dim Mois As Integer = 0
             Dim Annee As Integer = 0
-            Dim Caractere As String
+            Dim Jour_Texte As String
             Dim DateAvant, DateApres As String
             Dim Pos As Integer = 0
             Dim Heure As Integer = 0
@@ -24,9 +24,9 @@ Namespace DateHeure
 
                 Pos = DateAvant.IndexOf("/")
                 Jour = DateAvant.Substring(0, Pos)
-                Caractere = DateAvant.Substring(0, Pos)
+                Jour_Texte = DateAvant.Substring(0, Pos)
                 Pos += 1
-                Mois = DateAvant.Substring(Pos, DateAvant.IndexOf("/", Pos) - Len(Caractere) - 1)
+                Mois = DateAvant.Substring(Pos, DateAvant.IndexOf("/", Pos) - Len(Jour_Texte) - 1)
                 Annee = DateAvant.Substring(DateAvant.IndexOf("/", Pos) + 1)
 
                 Heure = DateApres.Split(":"c)(0)

@@ -94,7 +94,7 @@ Namespace Dates
             Dim Jour As Integer = 0
             Dim Mois As Integer = 0
             Dim Annee As Integer = 0
-            Dim Caractere As String
+            Dim Jour_Texte As String
             Dim Pos As Integer = 0
 
             ' Invalid input gives today's date, so callers cannot tell a bad string from today.
@@ -105,9 +105,9 @@ Namespace Dates
             Try
                 Pos = Valeur.IndexOf("/")
                 Jour = Valeur.Substring(0, Pos)
-                Caractere = Valeur.Substring(0, Pos)
+                Jour_Texte = Valeur.Substring(0, Pos)
                 Pos += 1
-                Mois = Valeur.Substring(Pos, Valeur.IndexOf("/", Pos) - Len(Caractere) - 1)
+                Mois = Valeur.Substring(Pos, Valeur.IndexOf("/", Pos) - Len(Jour_Texte) - 1)
                 Annee = Valeur.Substring(Valeur.IndexOf("/", Pos) + 1)
                 Return New Date(Annee, Mois, Jour)
             Catch ex As Exception

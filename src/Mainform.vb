@@ -68,7 +68,7 @@ Partial Public Class Mainform
 
     ''' <summary>
     ''' Public and True by default, so a caller that reads it sees success unless something sets it
-    ''' to False. Nothing in this class assigns it after construction.
+    ''' to False. Init and the loading screen set it to False when a startup step fails.
     ''' </summary>
     Public Init_Result_Ok As Boolean = True
 

@@ -25,12 +25,12 @@ Partial Public Class Mainform
         ' Only the checked command writes a value. If none is checked, the stored alignment stays
         ' as it was. X uses 0, 1, 2 for left, centre, right, and Y uses 0, 1, 2 for top, centre,
         ' bottom.
-        If cmdVERSO_ALIGN_X_Gauche.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, 0, Db)
-        If cmdVERSO_ALIGN_X_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, 1, Db)
-        If cmdVERSO_ALIGN_X_Droite.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, 2, Db)
-        If cmdVERSO_ALIGN_Y_Haut.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, 0, Db)
-        If cmdVERSO_ALIGN_Y_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, 1, Db)
-        If cmdVERSO_ALIGN_Y_Bas.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, 2, Db)
+        If cmdVERSO_ALIGN_X_Gauche.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, Impression.ModImpression.eAlign_X.Gauche, Db)
+        If cmdVERSO_ALIGN_X_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, Impression.ModImpression.eAlign_X.Centre, Db)
+        If cmdVERSO_ALIGN_X_Droite.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, Impression.ModImpression.eAlign_X.Droite, Db)
+        If cmdVERSO_ALIGN_Y_Haut.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, Impression.ModImpression.eAlign_Y.Haut, Db)
+        If cmdVERSO_ALIGN_Y_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, Impression.ModImpression.eAlign_Y.Centre, Db)
+        If cmdVERSO_ALIGN_Y_Bas.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, Impression.ModImpression.eAlign_Y.Bas, Db)
         Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Police_Style, UsrCHEQUE_Verso_Apercu.Verso_Police.Style, Db)
 
         Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.EXCEL_CHEQUE_COL_Ordre, CType(cmbEXCEL_CHEQUE_COL_Ordre.SelectedItem, ClsItem).ID, Db)

@@ -93,7 +93,7 @@ Partial Public Class Mainform
             tabEXCEL_PLUSIEURS_Listing(Idx, "CHEQUE_Ordre") = Mid(CStr(XlsSht(Start, ColumnOrdre).Value), 1, 100)
             tabEXCEL_PLUSIEURS_Listing(Idx, "CHEQUE_Montant") = Nombre.ModNombre.FromString(CStr(XlsSht(Start, ColumnMontant).Value), False)
             ' An ID of -1 means no back column was chosen, and then the back cell is left empty.
-            If ColumnVerso <> -1 Then
+            If ColumnVerso <> Combo.ModCombo.eVariable.Aucun Then
                 tabEXCEL_PLUSIEURS_Listing(Idx, "CHEQUE_Verso") = CStr(XlsSht(Start, ColumnVerso).Value)
             End If
 

@@ -407,11 +407,11 @@ Next_Row:
     Private Sub cmdSELECTIONNER_Tous_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles cmdSELECTIONNER_Tous.LinkClicked
         ' -2 marks Tous and -1 marks Aucun. Both are negative, so they tick no row when the pop-up
         ' reopens.
-        Fermer(LinkSearch.eResult.Selection, Combo.ModCombo.Variable_GetLibelle(Combo.eVariable.Tous, Combo.eGenre.Masculin), CStr(-2))
+        Fermer(LinkSearch.eResult.Selection, Combo.ModCombo.Variable_GetLibelle(Combo.eVariable.Tous, Combo.eGenre.Masculin), CStr(Combo.eVariable.Tous))
     End Sub
 
     Private Sub cmdSELECTIONNER_Aucun_LinkClicked(sender As Object, e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles cmdSELECTIONNER_Aucun.LinkClicked
-        Fermer(LinkSearch.eResult.Selection, Combo.ModCombo.Variable_GetLibelle(Combo.eVariable.Aucun, Combo.eGenre.Masculin), CStr(-1))
+        Fermer(LinkSearch.eResult.Selection, Combo.ModCombo.Variable_GetLibelle(Combo.eVariable.Aucun, Combo.eGenre.Masculin), CStr(Combo.eVariable.Aucun))
     End Sub
     Private Sub cmdAjouter_Click(sender As Object, e As System.EventArgs) Handles cmdAjouter.Click
         Fermer(LinkSearch.eResult.Ajout, Objet.Text, CStr(Objet.Tag))

@@ -85,9 +85,9 @@ Public Module ModCombo
 
         ' Placeholders always come before the data rows, in the order Vide, Aucun, Tous. After
         ' Clear nothing is selected.
-        If AddVide = True Then Combo.Items.Add(New ClsItem(0, Variable_GetLibelle(eVariable.Vide, Genre)))
-        If AddAucun = True Then Combo.Items.Add(New ClsItem(-1, Variable_GetLibelle(eVariable.Aucun, Genre)))
-        If AddTous = True Then Combo.Items.Add(New ClsItem(-2, Variable_GetLibelle(eVariable.Tous, Genre)))
+        If AddVide = True Then Combo.Items.Add(New ClsItem(eVariable.Vide, Variable_GetLibelle(eVariable.Vide, Genre)))
+        If AddAucun = True Then Combo.Items.Add(New ClsItem(eVariable.Aucun, Variable_GetLibelle(eVariable.Aucun, Genre)))
+        If AddTous = True Then Combo.Items.Add(New ClsItem(eVariable.Tous, Variable_GetLibelle(eVariable.Tous, Genre)))
 
         DB.Reader()
         Do While DB.Reader_Next = True
@@ -110,9 +110,9 @@ Public Module ModCombo
         Combo.DisplayMember = "Libelle"
         Combo.ValueMember = "ID"
 
-        If AddVide = True Then Combo.Items.Add(New ClsItem(0, Variable_GetLibelle(eVariable.Vide, Genre)))
-        If AddAucun = True Then Combo.Items.Add(New ClsItem(-1, Variable_GetLibelle(eVariable.Aucun, Genre)))
-        If AddTous = True Then Combo.Items.Add(New ClsItem(-2, Variable_GetLibelle(eVariable.Tous, Genre)))
+        If AddVide = True Then Combo.Items.Add(New ClsItem(eVariable.Vide, Variable_GetLibelle(eVariable.Vide, Genre)))
+        If AddAucun = True Then Combo.Items.Add(New ClsItem(eVariable.Aucun, Variable_GetLibelle(eVariable.Aucun, Genre)))
+        If AddTous = True Then Combo.Items.Add(New ClsItem(eVariable.Tous, Variable_GetLibelle(eVariable.Tous, Genre)))
 
         DB.Reader()
         Do While DB.Reader_Next = True

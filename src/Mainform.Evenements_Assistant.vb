@@ -352,19 +352,19 @@ Partial Public Class Mainform
         ' form is built. The grids and the preview are updated only after that.
         If Me.IsHandleCreated = False Then Exit Sub
 
-        Dim IsInit As Boolean = CType(sender, CheckBox).Checked
+        Dim Etat As Boolean = CType(sender, CheckBox).Checked
 
         ' Setting the other box fires this handler again. It then finds both boxes already equal,
         ' so the cycle stops after one extra pass.
-        chkEXCEL_CHEQUE_VERSO_Unique.Checked = IsInit
-        chkPLUSIEURS_CHEQUE_VERSO_Unique.Checked = IsInit
+        chkEXCEL_CHEQUE_VERSO_Unique.Checked = Etat
+        chkPLUSIEURS_CHEQUE_VERSO_Unique.Checked = Etat
 
         ' A unique verso means one shared text, so the per-row verso column is hidden. Per-row
         ' versos show the column and disable the shared text box.
-        tabEXCEL_PLUSIEURS_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(IsInit)
-        TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(IsInit)
+        tabEXCEL_PLUSIEURS_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(Etat)
+        TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(Etat)
 
-        txtVERSO_Content.Enabled = IsInit
+        txtVERSO_Content.Enabled = Etat
 
         ' Only the active mode's preview is refreshed.
         If optACTION_Un_cheque.Checked = True Then

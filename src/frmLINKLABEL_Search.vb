@@ -40,13 +40,13 @@ Public Class frmLINKLABEL_Search
         End If
     End Sub
 
-    Private Sub frmCOMBO_Search_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmLINKLABEL_Search_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The hook needs the window handle, which exists only from Load on, and it is released in
         ' Closing.
         mobjSubclassing = New SubClassing(Me.Handle)
     End Sub
 
-    Private Sub frmCOMBO_Search_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub frmLINKLABEL_Search_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         mobjSubclassing.ReleaseHandle()
         mobjSubclassing = Nothing
     End Sub
@@ -87,7 +87,7 @@ Public Class frmLINKLABEL_Search
 
         Dim INT_32 As Integer = 0
         Dim INT_64 As Long = 0
-        Dim Type_Double As Decimal = 0
+        Dim Type_Decimal As Decimal = 0
         Dim type_DTP As Date = Now
         Dim Type_Bool As Boolean = False
         Dim type_Str As String = ""
@@ -153,8 +153,8 @@ Public Class frmLINKLABEL_Search
                         ElseIf FieldType = INT_64.GetType.ToString Then
                             Col.DataType = INT_64.GetType
                             Col.TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
-                        ElseIf FieldType = Type_Double.GetType.ToString Then
-                            Col.DataType = Type_Double.GetType
+                        ElseIf FieldType = Type_Decimal.GetType.ToString Then
+                            Col.DataType = Type_Decimal.GetType
                             Col.TextAlign = C1.Win.C1FlexGrid.TextAlignEnum.RightCenter
 
                             Col.Format = "N2"

@@ -468,7 +468,7 @@ Partial Public Class Mainform
         TabPLUSIEURS_CHEQUE_Listing.Row = e.Row
 
         ' Opens editing on the payee column of the new row.
-        TabPLUSIEURS_CHEQUE_Listing.StartEditing(e.Row, TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUe_Ordre").Index)
+        TabPLUSIEURS_CHEQUE_Listing.StartEditing(e.Row, TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUE_Ordre").Index)
     End Sub
 
     Private Sub TabPLUSIEURS_CHEQUE_Listing_AfterDeleteRow(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles TabPLUSIEURS_CHEQUE_Listing.AfterDeleteRow

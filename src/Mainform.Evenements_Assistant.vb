@@ -25,12 +25,12 @@ Partial Public Class Mainform
         ' Only the checked command writes a value. If none is checked, the stored alignment stays
         ' as it was. X uses 0, 1, 2 for left, centre, right, and Y uses 0, 1, 2 for top, centre,
         ' bottom.
-        If cmdVERSO_ALIGN_X_Gauche.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, 0, Db)
-        If cmdVERSO_ALIGN_X_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, 1, Db)
-        If cmdVERSO_ALIGN_X_Droite.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, 2, Db)
-        If cmdVERSO_ALIGN_Y_Haut.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, 0, Db)
-        If cmdVERSO_ALIGN_Y_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, 1, Db)
-        If cmdVERSO_ALIGN_Y_Bas.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, 2, Db)
+        If cmdVERSO_ALIGN_X_Gauche.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, Impression.ModImpression.eAlign_X.Gauche, Db)
+        If cmdVERSO_ALIGN_X_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, Impression.ModImpression.eAlign_X.Centre, Db)
+        If cmdVERSO_ALIGN_X_Droite.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_X, Impression.ModImpression.eAlign_X.Droite, Db)
+        If cmdVERSO_ALIGN_Y_Haut.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, Impression.ModImpression.eAlign_Y.Haut, Db)
+        If cmdVERSO_ALIGN_Y_Centre.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, Impression.ModImpression.eAlign_Y.Centre, Db)
+        If cmdVERSO_ALIGN_Y_Bas.Checked = True Then Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Align_Y, Impression.ModImpression.eAlign_Y.Bas, Db)
         Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.VERSO_Police_Style, UsrCHEQUE_Verso_Apercu.Verso_Police.Style, Db)
 
         Config.Int.ModConfig_Int.Set_Valeur(Config.Int.eID.EXCEL_CHEQUE_COL_Ordre, CType(cmbEXCEL_CHEQUE_COL_Ordre.SelectedItem, ClsItem).ID, Db)
@@ -352,19 +352,19 @@ Partial Public Class Mainform
         ' form is built. The grids and the preview are updated only after that.
         If Me.IsHandleCreated = False Then Exit Sub
 
-        Dim IsInit As Boolean = CType(sender, CheckBox).Checked
+        Dim Etat As Boolean = CType(sender, CheckBox).Checked
 
         ' Setting the other box fires this handler again. It then finds both boxes already equal,
         ' so the cycle stops after one extra pass.
-        chkEXCEL_CHEQUE_VERSO_Unique.Checked = IsInit
-        chkPLUSIEURS_CHEQUE_VERSO_Unique.Checked = IsInit
+        chkEXCEL_CHEQUE_VERSO_Unique.Checked = Etat
+        chkPLUSIEURS_CHEQUE_VERSO_Unique.Checked = Etat
 
         ' A unique verso means one shared text, so the per-row verso column is hidden. Per-row
         ' versos show the column and disable the shared text box.
-        tabEXCEL_PLUSIEURS_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(IsInit)
-        TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(IsInit)
+        tabEXCEL_PLUSIEURS_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(Etat)
+        TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUE_Verso").Visible = Bool.ModBool.Inverser(Etat)
 
-        txtVERSO_Content.Enabled = IsInit
+        txtVERSO_Content.Enabled = Etat
 
         ' Only the active mode's preview is refreshed.
         If optACTION_Un_cheque.Checked = True Then
@@ -468,7 +468,7 @@ Partial Public Class Mainform
         TabPLUSIEURS_CHEQUE_Listing.Row = e.Row
 
         ' Opens editing on the payee column of the new row.
-        TabPLUSIEURS_CHEQUE_Listing.StartEditing(e.Row, TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUe_Ordre").Index)
+        TabPLUSIEURS_CHEQUE_Listing.StartEditing(e.Row, TabPLUSIEURS_CHEQUE_Listing.Cols("CHEQUE_Ordre").Index)
     End Sub
 
     Private Sub TabPLUSIEURS_CHEQUE_Listing_AfterDeleteRow(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles TabPLUSIEURS_CHEQUE_Listing.AfterDeleteRow

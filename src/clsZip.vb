@@ -6,7 +6,7 @@ Imports System.Security.Cryptography
 
 Imports ICSharpCode
 Imports System.IO.Compression
-Imports ICSharpCode.SharpZipLib.Checksums
+Imports ICSharpCode.SharpZipLib.Checksum
 Imports ICSharpCode.SharpZipLib.Zip
 Imports ICSharpCode.SharpZipLib.Core
 Imports ICSharpCode.SharpZipLib.Zip.Compression

@@ -238,7 +238,7 @@ Public Class clsZip
       Dim __LenChunk As Integer
       Dim __Buffer() As Byte
       Dim __ReadBytes As Integer
-      Dim __VideFinded As Boolean = False
+      Dim __EntreeTrouvee As Boolean = False
 
       If Fichier_Source = "" Then
         Return False
@@ -253,7 +253,7 @@ Public Class clsZip
       While Not __NewEntry Is Nothing
 
         If LCase(__NewEntry.Name) = LCase(Fichier_Source) Then
-          __VideFinded = True
+          __EntreeTrouvee = True
           Exit While
         End If
 
@@ -261,7 +261,7 @@ Public Class clsZip
 
       End While
 
-      If __VideFinded Then
+      If __EntreeTrouvee Then
 
         If System.IO.File.Exists(Fichier_Destination) = True Then
           System.IO.File.Delete(Fichier_Destination)
@@ -311,7 +311,7 @@ Public Class clsZip
     If Folder = "" Then Return
     If Not Folder.EndsWith("\") Then Folder &= "\"
 
-    Dim VideFinded As Boolean = False
+    Dim EntreeTrouvee As Boolean = False
 
     Dim __ZipIn As ZipInputStream = New ZipInputStream(File.OpenRead(_Zip_File))
     Try
@@ -322,14 +322,14 @@ Public Class clsZip
       Do While Not __NewEntry Is Nothing
 
         If LCase(__NewEntry.Name) = LCase(FileToExtract) Then
-          VideFinded = True
+          EntreeTrouvee = True
           Exit Do
         End If
         __NewEntry = __ZipIn.GetNextEntry()
 
       Loop
 
-      If VideFinded Then
+      If EntreeTrouvee Then
 
         Dim filename() As String = FileToExtract.Split(Chr(92), "/"c)
 

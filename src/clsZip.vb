@@ -168,18 +168,18 @@ Public Class clsZip
   Public Sub CreateZip()
 
     Dim __FS As FileStream = Nothing
-    Dim __Byte() As Byte
+    Dim __Buffer() As Byte
     Dim __LenChunk As Int64
     Dim __FSNewFile As FileStream = Nothing
     Dim __ZipOut As ZipOutputStream
     Dim __NewEntry As ZipEntry
     Dim __Counter As Integer
-    Dim __Bytes As Integer
+    Dim __ReadBytes As Integer
 
     Try
 
       __FSNewFile = File.Create(_Zip_File)
-      __Byte = New Byte(CInt(UnByte)) {}
+      __Buffer = New Byte(CInt(TailleTampon)) {}
       __LenChunk = 1
       __ZipOut = New ZipOutputStream(__FSNewFile)
 
@@ -198,9 +198,9 @@ Public Class clsZip
 
             Do While __Counter < __FS.Length
 
-              __Bytes = __FS.Read(__Byte, 0, __Byte.Length)
-              __ZipOut.Write(__Byte, 0, __Bytes)
-              __Counter += __Bytes
+              __ReadBytes = __FS.Read(__Buffer, 0, __Buffer.Length)
+              __ZipOut.Write(__Buffer, 0, __ReadBytes)
+              __Counter += __ReadBytes
 
             Loop
 
@@ -520,6 +520,6 @@ Public Class clsZip
   Private Files() As sFiles
   Private NbFiles As Integer
 
-  Private UnByte As Int64 = 1024
+  Private TailleTampon As Int64 = 1024
 
 End Class

@@ -115,26 +115,26 @@ Friend Module ModFlexgrid
     Private Class cRowHeader_Hide
         Inherits GridRendererOffice2010Silver
 
-        Public Overrides Sub OnDrawCell(ByVal flex As C1FlexGridBase, ByVal e As OwnerDrawCellEventArgs, ByVal cellType__1 As C1FlexGridRenderer.CellType)
+        Public Overrides Sub OnDrawCell(ByVal flex As C1FlexGridBase, ByVal e As OwnerDrawCellEventArgs, ByVal cellType As C1FlexGridRenderer.CellType)
             ' Cell types 3 and 5 are drawn as type 2 everywhere except in the current column.
-            If cellType__1 = 3 OrElse cellType__1 = 5 Then
+            If cellType = 3 OrElse cellType = 5 Then
                 If e.Col <> flex.Col Then
-                    cellType__1 = 2
+                    cellType = 2
                 End If
             End If
-            MyBase.OnDrawCell(flex, e, cellType__1)
+            MyBase.OnDrawCell(flex, e, cellType)
         End Sub
     End Class
 
     Private Class cRowHeader_Hide_All
         Inherits GridRendererOffice2010Silver
 
-        Public Overrides Sub OnDrawCell(ByVal flex As C1FlexGridBase, ByVal e As OwnerDrawCellEventArgs, ByVal cellType__1 As C1FlexGridRenderer.CellType)
+        Public Overrides Sub OnDrawCell(ByVal flex As C1FlexGridBase, ByVal e As OwnerDrawCellEventArgs, ByVal cellType As C1FlexGridRenderer.CellType)
             ' Cell types 3 and 5 are drawn as type 2 in every column, including the current one.
-            If cellType__1 = 3 OrElse cellType__1 = 5 Then
-                cellType__1 = 2
+            If cellType = 3 OrElse cellType = 5 Then
+                cellType = 2
             End If
-            MyBase.OnDrawCell(flex, e, cellType__1)
+            MyBase.OnDrawCell(flex, e, cellType)
         End Sub
     End Class
 

@@ -16,10 +16,10 @@ Namespace Excel
             Combo.ValueMember = "ID"
 
             If AddAucun = True Then
-                Combo.Items.Add(New ClsItem(-1, Variable_GetLibelle(eVariable.Aucun, eGenre.Feminin)))
+                Combo.Items.Add(New ClsItem(eVariable.Aucun, Variable_GetLibelle(eVariable.Aucun, eGenre.Feminin)))
             End If
             If AddTous = True Then
-                Combo.Items.Add(New ClsItem(-2, Variable_GetLibelle(eVariable.Tous, eGenre.Feminin)))
+                Combo.Items.Add(New ClsItem(eVariable.Tous, Variable_GetLibelle(eVariable.Tous, eGenre.Feminin)))
             End If
             ' 65–90 are the character codes for 'A'–'Z'. Only single-letter columns are offered.
             For I As Integer = 65 To 90

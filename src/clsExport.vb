@@ -488,7 +488,7 @@ Page_Suivante:
             ' fixed row count times the first row height times 1.35, so 2 rows of 20 px give 54
             ' px.
             Sheet.Columns(Entete_Col_Cpt).Width = C1.C1Excel.C1XLBook.PixelsToTwips(Tab.Cols(Colonnes(Entete_Col_Cpt).Col).WidthDisplay * 1.35)
-            Sheet.Rows(Excel_Row).Height = C1.C1Excel.C1XLBook.PixelsToTwips((Tab.Rows.Fixed * (CInt(Tab.Rows(0).HeightDisplay)) * 1.35))
+            Sheet.Rows(Excel_Row).Height = C1.C1Excel.C1XLBook.PixelsToTwips((Tab.Rows.Fixed * Tab.Rows(0).HeightDisplay * 1.35))
         Next
 
         ' Ajoute les entêtes Col

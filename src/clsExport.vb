@@ -405,8 +405,8 @@ Page_Suivante:
         Dim NewStr() As String
         Dim Entete_Col As Integer
         Dim Entete_Col_Cpt As Integer
-        Dim Ask_Cpt As Integer
-        Dim Cpt_Ask As Integer
+        Dim Titre_Cpt As Integer
+        Dim Ligne_Cpt As Integer
         Dim Merged_Col_Cpt As Integer
 
         Dim Valeur_Titre As String = ""
@@ -457,27 +457,27 @@ Page_Suivante:
             ' per line.
             Valeur_Titre = Replace(Valeur_Titre, vbCr, "")
             NewStr = Valeur_Titre.Split(vbLf)
-            For Ask_Cpt = 0 To NewStr.GetLength(0) - 1
-                Sheet.Item(Excel_Row, 0).Value = NewStr(Ask_Cpt)
+            For Titre_Cpt = 0 To NewStr.GetLength(0) - 1
+                Sheet.Item(Excel_Row, 0).Value = NewStr(Titre_Cpt)
                 Sheet.Item(Excel_Row, 0).Style = Style_Titre
                 Excel_Row += 1
-            Next Ask_Cpt
+            Next Titre_Cpt
             Excel_Row += 1
         End If
 
-        For Ask_Cpt = 1 To SousTitres.Count
+        For Titre_Cpt = 1 To SousTitres.Count
             ' Empty subtitles produce no rows at all.
-            If SousTitres(Ask_Cpt) <> "" Then
-                Valeur_Titre = SousTitres(Ask_Cpt)
+            If SousTitres(Titre_Cpt) <> "" Then
+                Valeur_Titre = SousTitres(Titre_Cpt)
                 Valeur_Titre = Replace(Valeur_Titre, vbCr, "")
                 NewStr = Valeur_Titre.Split(vbLf)
-                For Cpt_Ask = 0 To NewStr.GetLength(0) - 1
-                    Sheet.Item(Excel_Row, 0).Value = NewStr(Cpt_Ask)
+                For Ligne_Cpt = 0 To NewStr.GetLength(0) - 1
+                    Sheet.Item(Excel_Row, 0).Value = NewStr(Ligne_Cpt)
                     Sheet.Item(Excel_Row, 0).Style = Style_Entete
                     Excel_Row += 1
-                Next Cpt_Ask
+                Next Ligne_Cpt
             End If
-        Next Ask_Cpt
+        Next Titre_Cpt
 
         Excel_Row += 1
 

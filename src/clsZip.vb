@@ -6,7 +6,7 @@ Imports System.Security.Cryptography
 
 Imports ICSharpCode
 Imports System.IO.Compression
-Imports ICSharpCode.SharpZipLib.Checksums
+Imports ICSharpCode.SharpZipLib.Checksum
 Imports ICSharpCode.SharpZipLib.Zip
 Imports ICSharpCode.SharpZipLib.Core
 Imports ICSharpCode.SharpZipLib.Zip.Compression
@@ -168,18 +168,18 @@ Public Class clsZip
   Public Sub CreateZip()
 
     Dim __FS As FileStream = Nothing
-    Dim __Byte() As Byte
+    Dim __Buffer() As Byte
     Dim __LenChunk As Int64
     Dim __FSNewFile As FileStream = Nothing
     Dim __ZipOut As ZipOutputStream
     Dim __NewEntry As ZipEntry
     Dim __Counter As Integer
-    Dim __Bytes As Integer
+    Dim __ReadBytes As Integer
 
     Try
 
       __FSNewFile = File.Create(_Zip_File)
-      __Byte = New Byte(CInt(UnByte)) {}
+      __Buffer = New Byte(CInt(TailleTampon)) {}
       __LenChunk = 1
       __ZipOut = New ZipOutputStream(__FSNewFile)
 
@@ -198,9 +198,9 @@ Public Class clsZip
 
             Do While __Counter < __FS.Length
 
-              __Bytes = __FS.Read(__Byte, 0, __Byte.Length)
-              __ZipOut.Write(__Byte, 0, __Bytes)
-              __Counter += __Bytes
+              __ReadBytes = __FS.Read(__Buffer, 0, __Buffer.Length)
+              __ZipOut.Write(__Buffer, 0, __ReadBytes)
+              __Counter += __ReadBytes
 
             Loop
 
@@ -238,7 +238,7 @@ Public Class clsZip
       Dim __LenChunk As Integer
       Dim __Buffer() As Byte
       Dim __ReadBytes As Integer
-      Dim __VideFinded As Boolean = False
+      Dim __EntreeTrouvee As Boolean = False
 
       If Fichier_Source = "" Then
         Return False
@@ -253,7 +253,7 @@ Public Class clsZip
       While Not __NewEntry Is Nothing
 
         If LCase(__NewEntry.Name) = LCase(Fichier_Source) Then
-          __VideFinded = True
+          __EntreeTrouvee = True
           Exit While
         End If
 
@@ -261,7 +261,7 @@ Public Class clsZip
 
       End While
 
-      If __VideFinded Then
+      If __EntreeTrouvee Then
 
         If System.IO.File.Exists(Fichier_Destination) = True Then
           System.IO.File.Delete(Fichier_Destination)
@@ -311,7 +311,7 @@ Public Class clsZip
     If Folder = "" Then Return
     If Not Folder.EndsWith("\") Then Folder &= "\"
 
-    Dim VideFinded As Boolean = False
+    Dim EntreeTrouvee As Boolean = False
 
     Dim __ZipIn As ZipInputStream = New ZipInputStream(File.OpenRead(_Zip_File))
     Try
@@ -322,14 +322,14 @@ Public Class clsZip
       Do While Not __NewEntry Is Nothing
 
         If LCase(__NewEntry.Name) = LCase(FileToExtract) Then
-          VideFinded = True
+          EntreeTrouvee = True
           Exit Do
         End If
         __NewEntry = __ZipIn.GetNextEntry()
 
       Loop
 
-      If VideFinded Then
+      If EntreeTrouvee Then
 
         Dim filename() As String = FileToExtract.Split(Chr(92), "/"c)
 
@@ -520,6 +520,6 @@ Public Class clsZip
   Private Files() As sFiles
   Private NbFiles As Integer
 
-  Private UnByte As Int64 = 1024
+  Private TailleTampon As Int64 = 1024
 
 End Class

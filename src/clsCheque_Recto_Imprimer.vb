@@ -162,7 +162,7 @@ Public Class clsCheque_Recto_Imprimer
                     ' When enabled, the security character brackets the payee, the figures and the
                     ' words. When disabled, it is empty and adds nothing.
                     rot_Texte = rot_CHEQUE_SECURITE_Caractere & CHEQUE_Ordre & rot_CHEQUE_SECURITE_Caractere
-                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                 End If
             End If
         End If
@@ -175,7 +175,7 @@ Public Class clsCheque_Recto_Imprimer
             rot_Zone = ModConversion_Cm.ToMm(rot_ZoneCM)
             If Inside_Is(rot_Zone, CHEQUE_Zone) Then
                 rot_Texte = ModDate.Format(Opener.cldCHEQUE_Date.Value)
-                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
             End If
         End If
 
@@ -188,7 +188,7 @@ Public Class clsCheque_Recto_Imprimer
             If Inside_Is(rot_Zone, CHEQUE_Zone) Then
                 If Opener.txtCHEQUE_Ville.Text <> "" Then
                     rot_Texte = Opener.txtCHEQUE_Ville.Text
-                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                 End If
             End If
         End If
@@ -205,7 +205,7 @@ Public Class clsCheque_Recto_Imprimer
                     rot_Texte = rot_CHEQUE_SECURITE_Caractere & ModNombre.Format(CHEQUE_Montant) & rot_CHEQUE_SECURITE_Caractere
                     ' The figures use the print font enlarged by 2 points, right-aligned and
                     ' vertically centred. The one-line words use the same settings.
-                    ModImpression_Rotate90.Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
+                    ModImpression_Rotate90.Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
                 End If
             End If
 
@@ -250,7 +250,7 @@ Public Class clsCheque_Recto_Imprimer
                                 ' does not fit ends line one, and iIndex still points at it, so
                                 ' the second loop starts with that word.
                                 If Texte01_Left + Texte01_Largeur < Texte01_Right Then
-                                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                                    ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                                     Texte01_Left += Texte01_Largeur
                                 Else
                                     Exit While
@@ -269,7 +269,7 @@ Public Class clsCheque_Recto_Imprimer
                             If rot_Texte <> " " Then
                                 rot_Zone = New RectangleF(Texte01_Left, rot_Zone.Y, ModConversion_Cm.ToMm(rot_BANQUE.BANQUE_MONTANT_LETTRE_02_Largeur), rot_Zone.Height)
                                 Texte01_Largeur = Largeur_Get(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e)
-                                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
+                                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police, e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Gauche, eAlign_Y.Bas)
                                 Texte01_Left += Texte01_Largeur
                             End If
                             iIndex += 1
@@ -279,7 +279,7 @@ Public Class clsCheque_Recto_Imprimer
                         rot_ZoneCM = New RectangleF(Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_X), Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_Y), Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_Largeur), Convert.ToSingle(rot_BANQUE.BANQUE_MONTANT_LETTRE_01_Hauteur))
                         rot_Zone = ModConversion_Cm.ToMm(rot_ZoneCM)
                         rot_Texte = rot_CHEQUE_SECURITE_Caractere & FromNombre(CHEQUE_Montant, rot_BANQUE.BANQUE_DEVISE_Entier, rot_BANQUE.BANQUE_DEVISE_Decimale) & rot_CHEQUE_SECURITE_Caractere
-                        ModImpression_Rotate90.Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
+                        ModImpression_Rotate90.Texte_Zone(rot_Texte, New Font(Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.FontFamily, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Size + 2, Opener.usrCHEQUE_Recto_Apercu.RECTO_Police.Style), e, Opener.usrCHEQUE_Recto_Apercu.RECTO_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Droite, eAlign_Y.Centre)
                     End If
                 End If
             End If
@@ -299,7 +299,7 @@ Public Class clsCheque_Recto_Imprimer
                     ' The resize target is ten times the zone size in millimetres, so a 40 × 15 mm
                     ' zone gives 400 × 150. The image is still drawn into the adapted zone.
                     Using rot_Signature As System.Drawing.Image = Redimensionner(rot_IMAGE, New Rectangle(CInt(rot_Zone.X), CInt(rot_Zone.Y), CInt(rot_Zone.Width * 10), CInt(rot_Zone.Height * 10)))
-                        ModImpression_Rotate90.Image(e, rot_Signature, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone)
+                        ModImpression_Rotate90.Image(e, rot_Signature, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone)
                     End Using
                     rot_IMAGE.Dispose()
                 End If
@@ -332,22 +332,22 @@ Public Class clsCheque_Recto_Imprimer
             rot_Point2.X += rot_Zone.Width * (10 / 100)
             rot_Point2.Y += rot_Zone.Height * (10 / 100)
             Dim rot_Crayon As New Pen(Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, rot_Pen)
-            Ligne(e, rot_Crayon, Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            Ligne(e, rot_Crayon, Point_Adapteur(rot_Point1), Point_Adapteur(rot_Point2), CHEQUE_Zone)
             ' Each further line is the previous one shifted right by the same spacing, giving
             ' three parallel lines in all.
             rot_Point1.X += rot_Ordonnee
             rot_Point2.X += rot_Ordonnee
-            Ligne(e, rot_Crayon, Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            Ligne(e, rot_Crayon, Point_Adapteur(rot_Point1), Point_Adapteur(rot_Point2), CHEQUE_Zone)
             rot_Point1.X += rot_Ordonnee
             rot_Point2.X += rot_Ordonnee
-            Ligne(e, rot_Crayon, Point_Adpatateur(rot_Point1), Point_Adpatateur(rot_Point2), CHEQUE_Zone)
+            Ligne(e, rot_Crayon, Point_Adapteur(rot_Point1), Point_Adapteur(rot_Point2), CHEQUE_Zone)
             rot_Crayon.Dispose()
 
             ' The crossing text is centred on the whole cheque, not on a configured zone.
             If Opener.txtCHEQUE_BARRE_Texte.Text <> "" Then
                 rot_Zone = CHEQUE_Zone
                 rot_Texte = Opener.txtCHEQUE_BARRE_Texte.Text
-                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Police, e, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, Rectangle_Adpatateur(rot_Zone), CHEQUE_Zone, eAlign_X.Centre, eAlign_Y.Centre)
+                ModImpression_Rotate90.Texte_Zone(rot_Texte, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Police, e, Opener.usrCHEQUE_Recto_Apercu.CHEQUE_BARRE_Couleur, Rectangle_Adapteur(rot_Zone), CHEQUE_Zone, eAlign_X.Centre, eAlign_Y.Centre)
             End If
         End If
     End Sub
@@ -356,7 +356,7 @@ Public Class clsCheque_Recto_Imprimer
     ''' Maps a zone given in cheque millimetres to page coordinates for the chosen feed orientation.
     ''' It reads CHEQUE_Zone, so it is only valid after PrintPage has set that field.
     ''' </summary>
-    Private Function Rectangle_Adpatateur(ByVal Zone As RectangleF) As RectangleF
+    Private Function Rectangle_Adapteur(ByVal Zone As RectangleF) As RectangleF
         Dim rot_X As Single = 0
         Dim rot_Y As Single = 0
         rot_Y = 0
@@ -422,13 +422,13 @@ Public Class clsCheque_Recto_Imprimer
         rot_X -= ModConversion_Inch.ToMm(Printer.DefaultPageSettings.HardMarginX)
 
         ' ATTENTION: Les unités sont en MM et non CM !!
-        Rectangle_Adpatateur = New RectangleF(rot_X, rot_Y, Zone.Width, Zone.Height)
+        Rectangle_Adapteur = New RectangleF(rot_X, rot_Y, Zone.Width, Zone.Height)
     End Function
 
-    Private Function Point_Adpatateur(ByVal Zone As PointF) As PointF
+    Private Function Point_Adapteur(ByVal Zone As PointF) As PointF
         ' The point is wrapped in a 1 × 1 rectangle only to reuse the rectangle mapping; the size
         ' is discarded.
-        Dim rot_Zone As RectangleF = Rectangle_Adpatateur(New RectangleF(Zone, New Size(1, 1)))
+        Dim rot_Zone As RectangleF = Rectangle_Adapteur(New RectangleF(Zone, New Size(1, 1)))
         Return New PointF(rot_Zone.X, rot_Zone.Y)
     End Function
 

@@ -146,7 +146,7 @@ Public Class clsCheque_Verso_Imprimer
             ' A zone that falls outside the cheque is skipped, not clipped.
             If ModDessin.Inside_Is(Texte_Zone, CHEQUE_Zone) Then
                 Impression.Rotate90.ModImpression_Rotate90.Texte_Zone(Uses, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e, Opener.UsrCHEQUE_Verso_Apercu.Verso_Couleur,
-                                Rectangle_Adpatateur(Texte_Zone), CHEQUE_Zone, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y)
+                                Rectangle_Adapteur(Texte_Zone), CHEQUE_Zone, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y)
                 'ModImpression_Rotate90 - Affichage
             End If
 
@@ -172,7 +172,7 @@ Public Class clsCheque_Verso_Imprimer
             End Select
 
             If ModDessin.Inside_Is(Image_Zone, CHEQUE_Zone) Then
-                Impression.Rotate90.ModImpression_Rotate90.Image(e, Logo, Rectangle_Adpatateur(Image_Zone), CHEQUE_Zone)
+                Impression.Rotate90.ModImpression_Rotate90.Image(e, Logo, Rectangle_Adapteur(Image_Zone), CHEQUE_Zone)
             End If
 
 
@@ -201,7 +201,7 @@ Public Class clsCheque_Verso_Imprimer
 
             If ModDessin.Inside_Is(Texte_Zone, CHEQUE_Zone) Then
                 Impression.Rotate90.ModImpression_Rotate90.Texte_Zone(Uses, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e, Opener.UsrCHEQUE_Verso_Apercu.Verso_Couleur,
-                                Rectangle_Adpatateur(Texte_Zone), CHEQUE_Zone, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y)
+                                Rectangle_Adapteur(Texte_Zone), CHEQUE_Zone, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y)
                 'ModImpression_Rotate90 - Affichage
             End If
 
@@ -227,7 +227,7 @@ Public Class clsCheque_Verso_Imprimer
             End Select
 
             If ModDessin.Inside_Is(Image_Zone, CHEQUE_Zone) Then
-                Impression.Rotate90.ModImpression_Rotate90.Image(e, Logo, Rectangle_Adpatateur(Image_Zone), CHEQUE_Zone)
+                Impression.Rotate90.ModImpression_Rotate90.Image(e, Logo, Rectangle_Adapteur(Image_Zone), CHEQUE_Zone)
             End If
         End If
         If Not IsNothing(Logo) Then Logo.Dispose()
@@ -238,7 +238,7 @@ Public Class clsCheque_Verso_Imprimer
     ''' Turns a zone measured on the cheque into page coordinates for the chosen feed direction and
     ''' the printer margins.
     ''' </summary>
-    Private Function Rectangle_Adpatateur(ByVal Zone As RectangleF) As RectangleF
+    Private Function Rectangle_Adapteur(ByVal Zone As RectangleF) As RectangleF
         Dim Y As Single = 0
         Dim X As Single = 0
 
@@ -269,12 +269,12 @@ Public Class clsCheque_Verso_Imprimer
         ' X only has the hard horizontal margin removed. No paper offset applies to it.
         X = X - ModConversion_Inch.ToMm(Printer.DefaultPageSettings.HardMarginX)      'X
 
-        Rectangle_Adpatateur = New RectangleF(X, Y, Zone.Width, Zone.Height)
+        Rectangle_Adapteur = New RectangleF(X, Y, Zone.Width, Zone.Height)
     End Function
 
-    Private Function Point_Adpatateur(ByVal Zone As PointF) As PointF
+    Private Function Point_Adapteur(ByVal Zone As PointF) As PointF
         Dim Tmp = New RectangleF(Zone, New Size(1, 1))
-        Tmp = Rectangle_Adpatateur(Tmp)
-        Point_Adpatateur = New PointF(Tmp.X, Tmp.Y)
+        Tmp = Rectangle_Adapteur(Tmp)
+        Point_Adapteur = New PointF(Tmp.X, Tmp.Y)
     End Function
 End Class

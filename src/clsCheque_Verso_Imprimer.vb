@@ -59,7 +59,7 @@ Public Class clsCheque_Verso_Imprimer
     ''' </summary>
     Private Sub Printer_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles Printer.PrintPage
         Dim Logo As System.Drawing.Image
-        Dim Uses As String = ""
+        Dim Texte As String = ""
         Dim Largeur As Single = 0
         Dim Hauteur As Single = 0
         Dim Texte_Zone As RectangleF
@@ -108,14 +108,14 @@ Public Class clsCheque_Verso_Imprimer
         '---------------------------------------------------------------------
         'Chéque Verso
         '---------------------------------------------------------------------
-        Uses = VERSO_Content
+        Texte = VERSO_Content
         ' The text is measured once, and these values drive both alignment and the drawn size.
-        Largeur = Impression.Dimension.ModImpression_Dimension.Largeur_Get(Uses, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e.Graphics)
-        Hauteur = Impression.Dimension.ModImpression_Dimension.Hauteur_Get(Uses, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e.Graphics, Largeur, Impression.ModImpression.eAlign_X.Gauche)
+        Largeur = Impression.Dimension.ModImpression_Dimension.Largeur_Get(Texte, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e.Graphics)
+        Hauteur = Impression.Dimension.ModImpression_Dimension.Hauteur_Get(Texte, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e.Graphics, Largeur, Impression.ModImpression.eAlign_X.Gauche)
 
         ' With text and signature together, the text sits above the signature and the two are
         ' aligned as one block.
-        If Not (Uses = "") And Not IsNothing(Logo) Then
+        If Not (Texte = "") And Not IsNothing(Logo) Then
             'logo
             Texte_Zone = CHEQUE_Zone
             Select Case Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X
@@ -145,7 +145,7 @@ Public Class clsCheque_Verso_Imprimer
 
             ' A zone that falls outside the cheque is skipped, not clipped.
             If ModDessin.Inside_Is(Texte_Zone, CHEQUE_Zone) Then
-                Impression.Rotate90.ModImpression_Rotate90.Texte_Zone(Uses, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e, Opener.UsrCHEQUE_Verso_Apercu.Verso_Couleur,
+                Impression.Rotate90.ModImpression_Rotate90.Texte_Zone(Texte, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e, Opener.UsrCHEQUE_Verso_Apercu.Verso_Couleur,
                                 Rectangle_Adapteur(Texte_Zone), CHEQUE_Zone, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y)
                 'ModImpression_Rotate90 - Affichage
             End If
@@ -176,7 +176,7 @@ Public Class clsCheque_Verso_Imprimer
             End If
 
 
-        ElseIf Not (Uses = "") Then
+        ElseIf Not (Texte = "") Then
             'Texte seulement
 
             Texte_Zone = CHEQUE_Zone
@@ -200,7 +200,7 @@ Public Class clsCheque_Verso_Imprimer
             Texte_Zone.Height = Hauteur
 
             If ModDessin.Inside_Is(Texte_Zone, CHEQUE_Zone) Then
-                Impression.Rotate90.ModImpression_Rotate90.Texte_Zone(Uses, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e, Opener.UsrCHEQUE_Verso_Apercu.Verso_Couleur,
+                Impression.Rotate90.ModImpression_Rotate90.Texte_Zone(Texte, Opener.UsrCHEQUE_Verso_Apercu.Verso_Police, e, Opener.UsrCHEQUE_Verso_Apercu.Verso_Couleur,
                                 Rectangle_Adapteur(Texte_Zone), CHEQUE_Zone, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_X, Opener.UsrCHEQUE_Verso_Apercu.VERSO_Align_Y)
                 'ModImpression_Rotate90 - Affichage
             End If

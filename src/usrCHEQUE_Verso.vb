@@ -179,7 +179,6 @@ Public Class usrCHEQUE_Verso
         Dim Zone As Rectangle = Nothing
         Dim Signature_Image As Image = Nothing
         Dim Textes_Image As Image = Nothing
-        Dim Textes As String = ""
 
         ' Without these guards, the scale factor divides by zero and converting the result to
         ' Integer fails.
@@ -269,8 +268,7 @@ Public Class usrCHEQUE_Verso
             ' An empty text produces no text image. The mm-to-pixel factor is passed so the text
             ' is built at the preview's scale.
             If Verso_Content <> "" Then
-                Textes = Verso_Content
-                Textes_Image = TexteToImage(Textes, Verso_Police, Verso_Couleur, Me, CHEQUE_Zone_Facteur, VERSO_Align_X)
+                Textes_Image = TexteToImage(Verso_Content, Verso_Police, Verso_Couleur, Me, CHEQUE_Zone_Facteur, VERSO_Align_X)
             End If
         End If
 

@@ -109,7 +109,7 @@ Friend Module ModImagerie
         Img = ImageToGrayScale(Img)
         Dim F As frmTraitement
         Dim Level As Integer = 0
-        Dim Array As Bitmap
+        Dim Bmp As Bitmap
 
         'Initialisation
         F = New frmTraitement
@@ -121,18 +121,18 @@ Friend Module ModImagerie
         F.Progression.Maximum = Tolerance + 1
         F.Show()
         System.Windows.Forms.Application.DoEvents()
-        Array = Img
+        Bmp = Img
 
         'Niveaux de gris
         For Level = 255 - Tolerance To 255
             F.Progression.Value += 1
             ' DoEvents lets the progress window repaint during the loop.
             System.Windows.Forms.Application.DoEvents()
-            Array.MakeTransparent(Color.FromArgb(Level, Level, Level))
+            Bmp.MakeTransparent(Color.FromArgb(Level, Level, Level))
         Next
         F.Dispose()
         F = Nothing
-        Return Array
+        Return Bmp
     End Function
 
     ''' <summary>
@@ -150,7 +150,7 @@ Friend Module ModImagerie
         Dim R As Integer = 0
         Dim G As Integer = 0
         Dim B As Integer = 0
-        Dim Array As Bitmap
+        Dim Bmp As Bitmap
         Dim F As frmTraitement
 
         'Initialisation
@@ -163,9 +163,9 @@ Friend Module ModImagerie
         F.Progression.Maximum = Couleur_A.R - Couleur_De.R + 1
         F.Show()
         System.Windows.Forms.Application.DoEvents()
-        ' Array refers to Img itself, so Img must be a Bitmap. The caller's image is changed in
+        ' Bmp refers to Img itself, so Img must be a Bitmap. The caller's image is changed in
         ' place and returned.
-        Array = Img
+        Bmp = Img
 
         'Gestion des traitements des couleurs unis
         For R = Couleur_De.R To Couleur_A.R
@@ -173,13 +173,13 @@ Friend Module ModImagerie
             System.Windows.Forms.Application.DoEvents()
             For G = Couleur_De.G To Couleur_A.G
                 For B = Couleur_De.B To Couleur_A.B
-                    Array.MakeTransparent(Color.FromArgb(R, G, B))
+                    Bmp.MakeTransparent(Color.FromArgb(R, G, B))
                 Next
             Next
         Next
         F.Dispose()
         F = Nothing
-        Return Array
+        Return Bmp
     End Function
 
 

@@ -42,7 +42,7 @@ Friend Module ModImagerie
                ) As Image
 
         'Etape 1 : Dimension
-        Dim Blanc As Color = Color.FromArgb(100, CInt(Couleur.R), CInt(Couleur.G), CInt(Couleur.B))
+        Dim Blanc As Color = Color.FromArgb(100, Couleur.R, Couleur.G, Couleur.B)
         ' Blanc is Couleur at alpha 100 of 255. The 100x100 gradient runs at 20 degrees from that
         ' translucent shade to the opaque colour.
         Dim Dimension As Rectangle = New Rectangle(0, 0, 100, 100)

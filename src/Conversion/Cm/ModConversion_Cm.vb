@@ -8,8 +8,7 @@ Public Module ModConversion_Cm
     End Function
 
     Public Function ToMm(Zone As RectangleF) As RectangleF
-        Dim NewZone As New RectangleF(ToMm(Zone.X), ToMm(Zone.Y), ToMm(Zone.Width), ToMm(Zone.Height))
-        Return NewZone
+        Return New RectangleF(ToMm(Zone.X), ToMm(Zone.Y), ToMm(Zone.Width), ToMm(Zone.Height))
     End Function
 End Module
 End Namespace

@@ -118,8 +118,8 @@ Public Module ModCouleur
     ''' call can repeat the same colour for calls made in quick succession.
     ''' </summary>
     Public Function Hazard() As Color
-        Dim Couleur As System.Random = New System.Random
-        Return Color.FromArgb(Couleur.[Next](0, 255), Couleur.[Next](0, 255), Couleur.[Next](0, 255))
+        Dim Aleatoire As System.Random = New System.Random
+        Return Color.FromArgb(Aleatoire.[Next](0, 255), Aleatoire.[Next](0, 255), Aleatoire.[Next](0, 255))
     End Function
 
     ''' <summary>

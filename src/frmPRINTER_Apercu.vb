@@ -7,7 +7,7 @@ Public Class frmPRINTER_Apercu
         Apercu.Zoom = Zoom.Value / 100
     End Sub
 
-    Private Sub frmPrint_Apercu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmPRINTER_Apercu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Apercu.Zoom = Zoom.Value / 100
         cmbShowPage.Text = "1"
         Apercu.StartPage = 0

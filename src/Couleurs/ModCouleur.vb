@@ -126,7 +126,7 @@ Public Module ModCouleur
     ''' Adds Valeur to each channel and clamps the result to 0–255. A negative value darkens, and
     ''' alpha is kept. (200,50,0) with 100 gives (255,150,100).
     ''' </summary>
-    Public Function Eclaicir(Couleur As Color, Optional Valeur As Integer = 100) As Color
+    Public Function Eclaircir(Couleur As Color, Optional Valeur As Integer = 100) As Color
         Dim Rouge As Integer = Couleur.R + Valeur
         Dim Vert As Integer = Couleur.G + Valeur
         Dim Bleu As Integer = Couleur.B + Valeur

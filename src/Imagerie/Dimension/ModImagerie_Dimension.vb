@@ -146,7 +146,7 @@ Friend Module ModImagerie_Dimension
     ''' filled and stay transparent.
     ''' </summary>
     Public Function Redimensionner(ByVal img As Image, ByVal Container As Rectangle) As Image
-        Dim Bipmap As New Bitmap(img)
+        Dim Bmp As New Bitmap(img)
         Dim ImgResult As Bitmap
         Dim objGraphics As Graphics
         Dim newH, newW As Integer
@@ -156,21 +156,21 @@ Friend Module ModImagerie_Dimension
         newW = 0
         newH = 0
 
-        If Bipmap.Size.Width > Bipmap.Size.Height Then
+        If Bmp.Size.Width > Bmp.Size.Height Then
             'Redimensionnement de l'image à la Largeur maximum
             newW = Container.Width
-            newH = (Bipmap.Size.Height * Container.Width) / Bipmap.Size.Width
+            newH = (Bmp.Size.Height * Container.Width) / Bmp.Size.Width
             If newH > Container.Height Then
-                newW = (Bipmap.Size.Width * Container.Height) / Bipmap.Size.Height
+                newW = (Bmp.Size.Width * Container.Height) / Bmp.Size.Height
                 newH = Container.Height
             End If
         Else
             'Redimensionnement de l'image à la Hauteur maximum
-            newW = (Bipmap.Size.Width * Container.Height) / Bipmap.Size.Height
+            newW = (Bmp.Size.Width * Container.Height) / Bmp.Size.Height
             newH = Container.Height
             If newW > Container.Width Then
                 newW = Container.Width
-                newH = (Bipmap.Size.Height * Container.Width) / Bipmap.Size.Width
+                newH = (Bmp.Size.Height * Container.Width) / Bmp.Size.Width
             End If
         End If
 
@@ -187,12 +187,12 @@ Friend Module ModImagerie_Dimension
         'Positionnement de l'image
         X = (Container.Width - newW) \ 2
         Y = (Container.Height - newH) \ 2
-        objGraphics.DrawImage(Bipmap, X, Y, newW, newH)
+        objGraphics.DrawImage(Bmp, X, Y, newW, newH)
         objGraphics.Dispose()
         ' The returned image is a clone of ImgResult; the img passed in is not disposed here.
         img = DirectCast(ImgResult.Clone(), Image)
         ImgResult.Dispose()
-        Bipmap.Dispose()
+        Bmp.Dispose()
         Return img
     End Function
 
